@@ -1,0 +1,608 @@
+Imports System.IO
+Imports System.IO.Compression
+Imports System.Security.Policy
+Imports System.Windows
+Imports System.Windows.Controls
+Imports System.Windows.Documents
+Imports System.Windows.Ink
+Imports System.Windows.Input
+Imports System.Windows.Interop
+Imports System.Windows.Markup
+Imports System.Windows.Media
+Imports System.Windows.Media.Animation
+Imports System.Windows.Resources
+Imports System.Windows.Shapes
+Imports System.Windows.Threading
+Imports System.Drawing
+Imports Microsoft.Win32
+
+Partial Public Class MainWindow
+    Inherits System.Windows.Window
+
+    '--- GLOBAL VARIABLE ------------------
+    'appdata folder
+
+    '--- hotkey detection - global hotkey
+
+    '---personal window-----------------------
+
+    '---autohide---------------------------
+
+    '----other------------------------------
+    '---DEKLARASI FUNCTION-----------------------------------'
+    'agar memudahkan maka nama path harus disederhanakan terlebih dahulu sebelum dicocokan dengan nama spesifik software pada mainapp.vb
+    Function namain(ByVal path As String) As String
+        ' Drops one leading character at a time until no backslash is left, so only the text after
+        ' the last backslash remains. For example, "C:\Tools\app.exe" gives "app.exe". An empty
+        ' path gives "".
+        Dim infolder As Integer
+        Do
+            path = Mid(path, 2)
+            infolder = InStr(path, "\")
+        Loop Until infolder <= 0
+        namain = path
+    End Function
+    ''' <summary>
+    ''' Remove file format and .exe file format
+    ''' </summary>
+    ''' <param name="path">the source name of file</param>
+    Function namains(ByVal path As String) As String
+        Dim infolder As Integer
+        Do
+            path = Mid(path, 2)
+            infolder = InStr(path, "\")
+        Loop Until infolder <= 0
+        namains = path
+        ' Nothing compares as 0 against the Integer result of InStr here, so this loop runs only
+        ' when the name has a dot. It then trims from the end until no dot is left, which removes
+        ' everything from the first dot onward. For example, "C:\x\my.app.exe" gives "my".
+        If InStr(namains, ".") <> Nothing Then
+            Do
+                namains = Strings.Left(namains, namains.Length - 1)
+                infolder = InStr(namains, ".")
+            Loop Until infolder <= 0
+        End If
+    End Function
+    ''' <summary>
+    ''' Has no declared return type, so it returns Object. An empty path gives Nothing. A path whose
+    ''' icon cannot be extracted gives the addfile.png resource image instead of throwing.
+    ''' </summary>
+    Function geticon(path As String)
+        If path = "" Then
+            geticon = Nothing
+        Else
+            Try
+                Dim extractedicon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(path)
+                geticon = System.Windows.Interop.Imaging.CreateBitmapSourceFromHIcon(extractedicon.Handle, Int32Rect.Empty, System.Windows.Media.Imaging.BitmapSizeOptions.FromEmptyOptions())
+            Catch ex As Exception
+                geticon = New System.Windows.Media.Imaging.BitmapImage(New Uri("pack://application:,,,/addfile.png"))
+            End Try
+        End If
+    End Function
+
+    Sub loadpreference()
+        ' Each call adds another Tick handler, so this must run only once; mainbar_Loaded calls it
+        ' once. A 1 ms interval means ticking as often as the dispatcher allows.
+        hotkeydetect.Interval = TimeSpan.FromMilliseconds(1)
+        hotkeydetect.Start()
+        AddHandler hotkeydetect.Tick, AddressOf hotkeydetect_Tick
+
+        ' Each setting file holds "1" for on; any other content means off. A missing file keeps
+        ' the default shown in its Else branch.
+        Dim loadable As String
+        Dim locationfolder As String
+        locationfolder = appData & "Settings\"
+        loadable = ""
+        '----Loading Autohide Preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "autohide.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "autohide.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    isautohide = True
+                    settingsautohide.IsChecked = True
+                Else
+                    isautohide = False
+                    settingsautohide.IsChecked = False
+                End If
+            Catch ex As Exception
+            End Try
+        End If
+
+        '----Loading AutoClose preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "autoclose.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "autoclose.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    isautoclose = True
+                    settingsautoclose.IsChecked = True
+                Else
+                    isautoclose = False
+                    settingsautoclose.IsChecked = False
+                End If
+            Catch ex As Exception
+            End Try
+        Else
+            ' No saved file means auto close defaults to on.
+            isautoclose = True
+            settingsautoclose.IsChecked = True
+        End If
+
+        'auto start/autorun
+        If checkshortcut() = True Then
+            settingsautostart.IsChecked = True
+        Else
+            settingsautostart.IsChecked = False
+        End If
+
+        '----check AutoUpdate preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "autoupdate.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "autoupdate.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    isautoupdate = True
+                    settingsautoupdate.IsChecked = True
+                    Process.Start(App_Path() & "autoupdater.exe")
+                Else
+                    isautoupdate = False
+                    settingsautoupdate.IsChecked = False
+                End If
+            Catch ex As Exception
+            End Try
+        Else
+            ' No saved file means auto update defaults to on, and the updater is launched as well.
+            isautoupdate = True
+            settingsautoupdate.IsChecked = True
+            Process.Start(App_Path() & "autoupdater.exe")
+        End If
+
+        '----check auto save screenshot preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "autosavess.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "autosavess.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                ' This file holds either "0" for off or the folder to save into. Any other content
+                ' is taken as the path and turns the feature on.
+                If loadable <> "0" Then
+                    isautosavess = True
+                    settingsautosavess.IsChecked = True
+                    settingsautosavesspath.Text = loadable
+                Else
+                    isautosavess = False
+                    settingsautosavess.IsChecked = False
+                End If
+            Catch ex As Exception
+            End Try
+        End If
+
+        '----check enable hotkey preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "enablehotkey.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "enablehotkey.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    isenablehotkey = True
+                    settingsenablehotkey.IsChecked = True
+                Else
+                    isenablehotkey = False
+                    settingsenablehotkey.IsChecked = False
+                End If
+            Catch ex As Exception
+            End Try
+        Else
+            ' No saved file means the hotkey defaults to on.
+            isenablehotkey = True
+            settingsenablehotkey.IsChecked = True
+        End If
+
+        '----Loading AutoClose preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "autoclose.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "autoclose.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    isautoclose = True
+                    settingsautoclose.IsChecked = True
+                Else
+                    isautoclose = False
+                    settingsautoclose.IsChecked = False
+                End If
+            Catch ex As Exception
+            End Try
+        End If
+
+        '----check Copy History preference------'
+        copyhistorylastcopy = Clipboard.GetText()
+        If My.Computer.FileSystem.FileExists(locationfolder & "copyhistory.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "copyhistory.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    copyhistoryenable.IsChecked = True
+                    iscopyhistoryenable = True
+                    copyhistorytimer.Start()
+                Else
+                    copyhistoryenable.IsChecked = False
+                    iscopyhistoryenable = False
+                End If
+            Catch ex As Exception
+                ' A read error turns copy history off rather than leaving the checkbox unset.
+                copyhistoryenable.IsChecked = False
+                iscopyhistoryenable = False
+            End Try
+        Else
+            copyhistoryenable.IsChecked = False
+            iscopyhistoryenable = False
+        End If
+
+        '----Loading cursor effect preference----'
+        If My.Computer.FileSystem.FileExists(locationfolder & "cursor.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "cursor.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                If loadable = "1" Then
+                    cursoreffectenable.IsChecked = True
+                    mouseauradetector.Start()
+                Else
+                    cursoreffectenable.IsChecked = False
+                End If
+            Catch ex As Exception
+                cursoreffectenable.IsChecked = False
+            End Try
+        Else
+            cursoreffectenable.IsChecked = False
+        End If
+
+        '---Loading cursor theme preference------
+        If My.Computer.FileSystem.FileExists(locationfolder & "cursortheme.txt") = True Then
+            ' This read is not inside a Try. A read failure here leaves loadpreference early, so
+            ' the language, theme and disappear list are never loaded.
+            Dim reader As New StreamReader(locationfolder & "cursortheme.txt")
+            loadable = reader.ReadToEnd()
+            reader.Close()
+            ' A value of "1" selects ripple. Any other content falls back to ball2 at index 0.
+            If loadable = "0" Then
+                setmouseaura("ball2.PNG")
+                cursoreffectselection.SelectedIndex = 0
+                mouseaura.Opacity = 0.2
+            ElseIf loadable = "1" Then
+                setmouseaura("ripple.png")
+                cursoreffectselection.SelectedIndex = 1
+                mouseaura.Opacity = 0.2
+            Else
+                setmouseaura("ball2.PNG")
+                cursoreffectselection.SelectedIndex = 0
+                mouseaura.Opacity = 0.2
+            End If
+        End If
+
+        '----check language preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "languages.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "languages.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                ' The file holds the combo index as text. Non-numeric content throws on
+                ' conversion, and the Catch then falls back to index 0 and English.
+                settingslanguages.SelectedIndex = loadable
+                translate(getlanguages(loadable))
+            Catch ex As Exception
+                settingslanguages.SelectedIndex = 0
+                translate("english")
+            End Try
+        Else
+            settingslanguages.SelectedIndex = 0
+            translate("english")
+        End If
+
+        '----check theme preference------'
+        If My.Computer.FileSystem.FileExists(locationfolder & "theme.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "theme.txt")
+                loadable = reader.ReadToEnd()
+                reader.Close()
+                settingstheme.SelectedIndex = loadable
+                themechanger(loadable)
+            Catch ex As Exception
+                settingstheme.SelectedIndex = 8
+                themechanger(0)
+            End Try
+        Else
+            settingstheme.SelectedIndex = 8
+            themechanger(0)
+        End If
+
+        '---Loading disappear list---
+        If My.Computer.FileSystem.FileExists(locationfolder & "disappear.txt") = True Then
+            Try
+                Dim reader As New StreamReader(locationfolder & "disappear.txt")
+                Dim values As String
+                values = ""
+                Do
+                    values = reader.ReadLine
+                    ' ReadLine returns Nothing at the end of the file. Nothing equals "" in this
+                    ' comparison, so neither blank lines nor the end marker are added.
+                    If values <> "" Then
+                        disappearlist.Items.Add(values)
+                    End If
+                Loop Until values Is Nothing
+                reader.Close()
+            Catch ex As Exception
+
+            End Try
+        End If
+    End Sub
+    '-----EVENT CLOSING LIST -------------------------------------------------------------
+    Private Sub disappear_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        ' Cancelled and hidden so the same window instance can be shown again later.
+        e.Cancel = True
+        disappear.Hide()
+    End Sub
+    Private Sub album_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        e.Cancel = True
+        sender.hide()
+    End Sub
+    Private Sub about_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        e.Cancel = True
+        sender.hide()
+    End Sub
+    Private Sub help_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        e.Cancel = True
+        sender.hide()
+    End Sub
+    Private Sub settings_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs)
+        e.Cancel = True
+        sender.hide()
+    End Sub
+    Private Sub mainbar_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles mainbar.Closing
+        ' Hides the tray icon on exit so it does not linger in the notification area.
+        notif.Visible = False
+    End Sub
+    Private Sub mainbar_Loaded(sender As Object, e As System.Windows.RoutedEventArgs) Handles mainbar.Loaded
+        ' Kept collapsed while the helper windows and preferences are built, and made visible only
+        ' at the end.
+        Me.Visibility = System.Windows.Visibility.Collapsed
+        Me.Top = 0
+        Me.Left = 0
+        ' The bar spans the full screen width, 20 units high, at the top-left corner.
+        Me.Width = screenwidth
+        Me.Height = 20
+        bar.Width = Me.Width
+        bar.Height = Me.Height
+        mainbar.Opacity = 0.9
+        bar.Opacity = mainbar.Opacity
+        ' Runs before loadpreference, which sets checkboxes and combos on these windows and starts
+        ' their timers.
+        createmessenger()
+        createpersonal()
+        createrun()
+        createmyapps()
+        createquicknote()
+        createmultiwindow()
+        createmyappsitemcontextmenu()
+        createmyappsfoldercontextmenu()
+        createmusicplayer()
+        createmusicalbum()
+        createsettings()
+        createhelp()
+        createabout()
+        createnotif()
+        createcursoreffect()
+        createmouseaura()
+        createdisappear()
+        createcopyhistory()
+
+        'Hide show desktop mouse aura
+        Helper.RemoveFromAltTab(New WindowInteropHelper(mouseaura).Handle)
+
+        'This is the important part - create application paths
+        If System.IO.Directory.Exists(appData & "Apps") = False Then
+            System.IO.Directory.CreateDirectory(appData & "Apps")
+        End If
+        If System.IO.Directory.Exists(appData & "Apps\Modif") = False Then
+            System.IO.Directory.CreateDirectory(appData & "Apps\Modif")
+        End If
+        If System.IO.Directory.Exists(appData & "Apps\Modif\Folder") = False Then
+            System.IO.Directory.CreateDirectory(appData & "Apps\Modif\Folder")
+        End If
+        If System.IO.Directory.Exists(appData & "Settings") = False Then
+            ' A missing Settings folder marks a first run, so the intro help is shown once.
+            System.IO.Directory.CreateDirectory(appData & "Settings")
+            help.Show()
+            showhelp("intro")
+        End If
+        If System.IO.Directory.Exists(appData & "Music") = False Then
+            System.IO.Directory.CreateDirectory(appData & "Music")
+        End If
+        If System.IO.Directory.Exists(appData & "Copyhistory") = False Then
+            System.IO.Directory.CreateDirectory(appData & "Copyhistory")
+        End If
+        Try
+            ' Rewritten on every start. A write failure is ignored and does not stop startup.
+            Dim writer As New StreamWriter(appData & "version.txt")
+            writer.Write("143")
+            writer.Close()
+        Catch ex As Exception
+
+        End Try
+        'Loading user saved preference
+        loadmyapps() 'Loading apps
+        loadmusic()  'loading music
+        loadpreference()
+        refreshcopyhistory()
+        hwndchange.Start()
+        multigridposition.Start()
+        multiwindowmove.Start()
+        mplayer.LoadedBehavior = MediaState.Manual
+        'Start autohide
+        autohide.Interval = TimeSpan.FromMilliseconds(1)
+        AddHandler autohide.Tick, AddressOf autohide_Tick
+        autohide.Start()
+        Me.Visibility = System.Windows.Visibility.Visible
+    End Sub
+
+
+    '-----APPS START HERE --------------------------------------------------------
+    Private Sub runpath_KeyDown(sender As System.Windows.Controls.TextBox, e As System.Windows.Input.KeyEventArgs)
+        If e.Key = Key.Return Then
+            Try
+                ' The text goes to the shell as typed, so paths, documents and commands are all
+                ' accepted. The box is cleared whether or not the start succeeded.
+                System.Diagnostics.Process.Start(sender.Text)
+            Catch ex As Exception
+                ' The error text follows the language setting: Indonesian only for "indonesia",
+                ' English otherwise.
+                If languages = "indonesia" Then
+                    MsgBox("Perintah atau lokasi yang anda masukan tidak dapat dijalankan", MsgBoxStyle.Critical, "DeskCom Error")
+                Else
+                    MsgBox("Error - No such path or command can be executed", MsgBoxStyle.Critical, "DeskCom Error")
+                End If
+            End Try
+            sender.Text = ""
+            If isautoclose = True Then
+                closewindow("null")
+            End If
+        End If
+    End Sub
+    '----personal--------
+    Private Sub personallabel_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs) Handles personallabel.MouseDown
+        ' Called before the toggle, with "personal" as the argument.
+        closewindow("personal")
+        personal.Show()
+        ' Gives focus back to the bar after the menu window is shown.
+        Me.Activate()
+        ' ispersonal tracks whether the menu is open, so each click toggles between show and hide.
+        If ispersonal = False Then
+            personal.Top = Me.Height
+            Dim personalshow As New ThicknessAnimation()
+            ' Slides in from -150, the menu's full width, so it starts fully off its left edge.
+            personalshow.From = New Thickness(-150, 0, 0, 0)
+            personalshow.To = New Thickness(0, 0, 0, 0)
+            personalshow.Duration = New Duration(TimeSpan.FromSeconds(0.5))
+            personalgrid.BeginAnimation(Grid.MarginProperty, personalshow)
+            Dim personalfade As New DoubleAnimation()
+            personalfade.From = 0.1
+            personalfade.To = 0.9
+            personalfade.Duration = New Duration(TimeSpan.FromSeconds(0.5))
+            personal.BeginAnimation(Window.OpacityProperty, personalfade)
+            personal.Width = 150
+            ' sender is late-bound here; it must expose a margin so the menu lines up under the
+            ' label.
+            personal.Left = sender.margin.left
+            ispersonal = True
+            Exit Sub
+        Else
+            Dim personalhide As New ThicknessAnimation()
+            ' Starts from the current margin, so a click during the show animation reverses from
+            ' where it is.
+            personalhide.From = New Thickness(personalgrid.Margin.Left, 0, 0, 0)
+            personalhide.To = New Thickness(-150, 0, 0, 0)
+            personalhide.Duration = New Duration(TimeSpan.FromSeconds(0.5))
+            personalgrid.BeginAnimation(Grid.MarginProperty, personalhide)
+            Dim personalfade As New DoubleAnimation()
+            personalfade.From = 0.9
+            ' The window is faded to 0 but stays shown; it is never hidden here.
+            personalfade.To = 0
+            personalfade.Duration = New Duration(TimeSpan.FromSeconds(0.5))
+            personal.BeginAnimation(Window.OpacityProperty, personalfade)
+            ispersonal = False
+            Exit Sub
+        End If
+    End Sub
+    Private Sub anylabel_MouseLeave(sender As Object, e As System.Windows.Input.MouseEventArgs)
+        mouseleaveme(themecolor, sender)
+    End Sub
+    Private Sub anylabel_MouseMove(sender As Object, e As System.Windows.Input.MouseEventArgs)
+        mousehoverme(themecolor, sender)
+    End Sub
+    Private Sub personalexplorer_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        ' Launch failures for these shortcuts are ignored silently. Auto close still applies
+        ' afterwards.
+        Try
+            Process.Start("explorer.exe")
+        Catch ex As Exception
+        End Try
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalcontrol_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        Try
+            ' Resolved by the shell through the system search path, so no full path is needed.
+            Process.Start("control")
+        Catch ex As Exception
+        End Try
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalnotepad_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        Try
+            Process.Start("notepad.exe")
+        Catch ex As Exception
+        End Try
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalpaint_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        Try
+            Process.Start("mspaint.exe")
+        Catch ex As Exception
+        End Try
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalsettings_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        settings.Show()
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalhelp_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        showhelp("intro")
+        help.Show()
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalabout_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        about.Show()
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personalexit_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        ' Closing the bar raises mainbar_Closing, which hides the tray icon.
+        Me.Close()
+    End Sub
+
+    Private Sub personalcalculator_MouseDown(sender As Object, e As System.Windows.Input.MouseButtonEventArgs)
+        Try
+            Process.Start("calc")
+        Catch ex As Exception
+        End Try
+        If isautoclose = True Then
+            closewindow("null")
+        End If
+    End Sub
+    Private Sub personallabel_MouseLeave(sender As Object, e As System.Windows.Input.MouseEventArgs) Handles personallabel.MouseLeave
+        mouseleaveme(themecolor, sender)
+    End Sub
+    Private Sub personallabel_MouseMove(sender As Object, e As System.Windows.Input.MouseEventArgs) Handles personallabel.MouseMove
+        mousehoverme(themecolor, sender)
+    End Sub
+
+
+End Class
