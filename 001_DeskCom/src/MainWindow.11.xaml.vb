@@ -200,51 +200,51 @@ Partial Public Class MainWindow
                 And GetAsyncKeyState(Keys.D1) Then
                 ' Sound effects are turned off only for the layout switch and turned back on right
                 ' after. hwndchange is stopped during the call and started again afterwards.
-                isenablesoundeffect = False
+                issoundeffect = False
                 hwndchange.Stop()
                 multichangemode(0, True)
                 hwndchange.Start()
-                isenablesoundeffect = True
+                issoundeffect = True
             End If
             If My.Computer.Keyboard.AltKeyDown And (GetAsyncKeyState(Keys.W) Or GetAsyncKeyState(Keys.F8)) _
                 And GetAsyncKeyState(Keys.D2) Then
-                isenablesoundeffect = False
+                issoundeffect = False
                 hwndchange.Stop()
                 multichangemode(1, True)
                 hwndchange.Start()
-                isenablesoundeffect = True
+                issoundeffect = True
             End If
             If My.Computer.Keyboard.AltKeyDown And (GetAsyncKeyState(Keys.W) Or GetAsyncKeyState(Keys.F8)) _
                 And GetAsyncKeyState(Keys.D3) Then
-                isenablesoundeffect = False
+                issoundeffect = False
                 hwndchange.Stop()
                 multichangemode(2, True)
                 hwndchange.Start()
-                isenablesoundeffect = True
+                issoundeffect = True
             End If
             If My.Computer.Keyboard.AltKeyDown And (GetAsyncKeyState(Keys.W) Or GetAsyncKeyState(Keys.F8)) _
                 And GetAsyncKeyState(Keys.D4) Then
-                isenablesoundeffect = False
+                issoundeffect = False
                 hwndchange.Stop()
                 multichangemode(3, True)
                 hwndchange.Start()
-                isenablesoundeffect = True
+                issoundeffect = True
             End If
             If My.Computer.Keyboard.AltKeyDown And (GetAsyncKeyState(Keys.W) Or GetAsyncKeyState(Keys.F8)) _
                 And GetAsyncKeyState(Keys.D5) Then
-                isenablesoundeffect = False
+                issoundeffect = False
                 hwndchange.Stop()
                 multichangemode(4, True)
                 hwndchange.Start()
-                isenablesoundeffect = True
+                issoundeffect = True
             End If
             If My.Computer.Keyboard.AltKeyDown And (GetAsyncKeyState(Keys.W) Or GetAsyncKeyState(Keys.F8)) _
                 And GetAsyncKeyState(Keys.D6) Then
-                isenablesoundeffect = False
+                issoundeffect = False
                 hwndchange.Stop()
                 multichangemode(5, True)
                 hwndchange.Start()
-                isenablesoundeffect = True
+                issoundeffect = True
             End If
         End If
     End Sub

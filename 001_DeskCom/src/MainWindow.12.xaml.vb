@@ -230,6 +230,7 @@ Partial Public Class MainWindow
         helpmenu.Background = bar.Background
 
         cursoreffect.Background = bar.Background
+        copyhistory.Background = bar.Background
 
 
         about.Background = bar.Background
@@ -605,6 +606,19 @@ Partial Public Class MainWindow
             End Try
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Lists each album folder under appData + "Music\" in both the player's combo and the album
+    ''' manager's list, in the same order, so one index names the same album in both.
+    ''' </summary>
+    Sub loadmusic()
+        musicplayeralbum.Items.Clear()
+        albumalbumlist.Items.Clear()
+        For Each albumfolder As String In Directory.GetDirectories(appData + "Music\")
+            musicplayeralbum.Items.Add(namain(albumfolder))
+            albumalbumlist.Items.Add(namain(albumfolder))
+        Next
     End Sub
 
 End Class

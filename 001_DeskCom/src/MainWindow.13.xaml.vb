@@ -490,4 +490,94 @@ Partial Public Class MainWindow
 
     End Sub
 
+    ''' <summary>
+    ''' Builds the help window: the topic menu on the left, each item tagged with the topic that
+    ''' showhelp takes, and the topic text on the right. Both sides scroll.
+    ''' </summary>
+    Public Sub createhelp()
+        help.WindowStartupLocation = WindowStartupLocation.CenterScreen
+        help.Width = 600
+        help.Height = 400
+        help.ResizeMode = ResizeMode.NoResize
+        help.Icon = Media.Imaging.BitmapFrame.Create(New Uri("pack://application:,,,/deskcom.ico"))
+        helpgrid.VerticalAlignment = VerticalAlignment.Top
+        helpgrid.HorizontalAlignment = HorizontalAlignment.Left
+        helpgrid.Margin = New Thickness(0, 0, 0, 0)
+        helpmenuscroll.VerticalAlignment = VerticalAlignment.Top
+        helpmenuscroll.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenuscroll.Width = 170
+        helpmenuscroll.Height = 360
+        helpmenuscroll.VerticalScrollBarVisibility = ScrollBarVisibility.Auto
+        ' The menu fills its column, so the theme background set on it covers the whole side.
+        helpmenu.MinHeight = helpmenuscroll.Height
+        ' translate names the other items.
+        helpmenudisappear.Text = "Disappear Mode"
+        Dim items() As TextBlock = {helpmenuintro, helpmenufeatures, helpmenugeneral, helpmenuapps, helpmenumultiwindow, helpmenumusicplayer, helpmenusettings, helpmenuhotkey, helpmenudisappear}
+        Dim topics() As String = {"intro", "features", "general", "apps", "multiwindow", "musicplayer", "settings", "hotkey", "disappear"}
+        For i As Integer = 0 To items.Length - 1
+            items(i).Tag = topics(i)
+            items(i).VerticalAlignment = VerticalAlignment.Top
+            items(i).HorizontalAlignment = HorizontalAlignment.Left
+            items(i).Margin = New Thickness(10, 10 + 30 * i, 0, 0)
+            items(i).FontSize = 14
+            items(i).FontWeight = FontWeights.Bold
+            items(i).Cursor = Cursors.Hand
+            helpmenu.Children.Add(items(i))
+            AddHandler items(i).MouseDown, AddressOf helpmenu_MouseDown
+        Next
+        helpmenuscroll.Content = helpmenu
+        helpcontentscroll.VerticalAlignment = VerticalAlignment.Top
+        helpcontentscroll.HorizontalAlignment = HorizontalAlignment.Left
+        helpcontentscroll.Margin = New Thickness(helpmenuscroll.Width, 0, 0, 0)
+        helpcontentscroll.Width = help.Width - helpmenuscroll.Width - 20
+        helpcontentscroll.Height = helpmenuscroll.Height
+        helpcontentscroll.VerticalScrollBarVisibility = ScrollBarVisibility.Auto
+        helpcontent.Margin = New Thickness(10, 10, 10, 10)
+        helpcontent.FontSize = 14
+        helpcontent.TextWrapping = TextWrapping.Wrap
+        helpcontentscroll.Content = helpcontent
+        helpgrid.Children.Add(helpmenuscroll)
+        helpgrid.Children.Add(helpcontentscroll)
+        help.Content = helpgrid
+        AddHandler help.Closing, AddressOf help_Closing
+    End Sub
+
+    ''' <summary>
+    ''' Builds the about window: the logo and the product name at the top and the text that
+    ''' translate sets below them.
+    ''' </summary>
+    Public Sub createabout()
+        about.WindowStartupLocation = WindowStartupLocation.CenterScreen
+        about.Width = 400
+        about.Height = 260
+        about.ResizeMode = ResizeMode.NoResize
+        about.Title = "About Deskcom"
+        about.Icon = Media.Imaging.BitmapFrame.Create(New Uri("pack://application:,,,/deskcom.ico"))
+        aboutgrid.VerticalAlignment = VerticalAlignment.Top
+        aboutgrid.HorizontalAlignment = HorizontalAlignment.Left
+        aboutgrid.Margin = New Thickness(0, 0, 0, 0)
+        aboutlogo.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/deskcom.ico"))
+        aboutlogo.VerticalAlignment = VerticalAlignment.Top
+        aboutlogo.HorizontalAlignment = HorizontalAlignment.Left
+        aboutlogo.Margin = New Thickness(10, 10, 0, 0)
+        aboutlogo.Width = 48
+        aboutlogo.Height = 48
+        abouttitle.VerticalAlignment = VerticalAlignment.Top
+        abouttitle.HorizontalAlignment = HorizontalAlignment.Left
+        abouttitle.Margin = New Thickness(70, 20, 0, 0)
+        abouttitle.Text = "Fentenor Deskcom"
+        abouttitle.FontSize = 20
+        abouttitle.FontWeight = FontWeights.Bold
+        abouttext.VerticalAlignment = VerticalAlignment.Top
+        abouttext.HorizontalAlignment = HorizontalAlignment.Left
+        abouttext.Margin = New Thickness(10, 70, 0, 0)
+        abouttext.Width = about.Width - 40
+        abouttext.TextWrapping = TextWrapping.Wrap
+        aboutgrid.Children.Add(aboutlogo)
+        aboutgrid.Children.Add(abouttitle)
+        aboutgrid.Children.Add(abouttext)
+        about.Content = aboutgrid
+        AddHandler about.Closing, AddressOf about_Closing
+    End Sub
+
 End Class

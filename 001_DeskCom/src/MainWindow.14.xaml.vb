@@ -9,10 +9,6 @@ Imports System.IO
 
 Partial Public Class MainWindow
     Inherits Window
-    Declare Function GetAsyncKeyState Lib "user32.dll" (ByVal vKey As Integer) As UShort
-    Private Declare Function SetWindowLong Lib "user32" Alias "SetWindowLongA" (ByVal hwnd As IntPtr, ByVal nIndex As Integer, ByVal dwNewLong As Integer) As Integer
-    Private Declare Function GetWindowLong Lib "user32" Alias "GetWindowLongA" (ByVal hwnd As IntPtr, ByVal nIndex As Integer) As Integer
-    Const WS_EX_TRANSPARENT As Integer = &H20
 
     Private Sub cursoreffectlabel_MouseDown(sender As Object, e As MouseButtonEventArgs)
         closewindow("cursoreffect")
@@ -125,6 +121,58 @@ Partial Public Class MainWindow
 
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' Builds the cursor effect panel: the enable box, the effect choice in the order loadpreference
+    ''' uses (0 ball, 1 ripple) and the note that translate sets. It starts just below the bar at
+    ''' zero opacity like the other panels.
+    ''' </summary>
+    Public Sub createcursoreffect()
+        cursoreffect.Background = Me.Background
+        cursoreffect.AllowsTransparency = True
+        cursoreffect.Width = 200
+        cursoreffect.Height = 150
+        cursoreffect.Top = Me.Height
+        cursoreffect.Opacity = 0
+        cursoreffect.ResizeMode = ResizeMode.NoResize
+        cursoreffect.WindowStyle = WindowStyle.None
+        cursoreffect.ShowInTaskbar = False
+        cursoreffect.Topmost = True
+        cursoreffectgrid.VerticalAlignment = VerticalAlignment.Top
+        cursoreffectgrid.HorizontalAlignment = HorizontalAlignment.Left
+        cursoreffectgrid.Width = cursoreffect.Width
+        cursoreffectgrid.Height = cursoreffect.Height
+        cursoreffectgrid.Margin = New Thickness(0, 0, 0, 0)
+        cursoreffectenable.VerticalAlignment = VerticalAlignment.Top
+        cursoreffectenable.HorizontalAlignment = HorizontalAlignment.Left
+        cursoreffectenable.Margin = New Thickness(10, 10, 0, 0)
+        cursoreffectenable.Content = "Enable Cursor Effect"
+        cursoreffectenable.FontWeight = FontWeights.Bold
+        cursoreffectselectlabel.VerticalAlignment = VerticalAlignment.Top
+        cursoreffectselectlabel.HorizontalAlignment = HorizontalAlignment.Left
+        cursoreffectselectlabel.Margin = New Thickness(5, 35, 0, 0)
+        cursoreffectselectlabel.Content = "Effect"
+        cursoreffectselectlabel.FontWeight = FontWeights.Bold
+        cursoreffectselection.VerticalAlignment = VerticalAlignment.Top
+        cursoreffectselection.HorizontalAlignment = HorizontalAlignment.Left
+        cursoreffectselection.Margin = New Thickness(60, 38, 0, 0)
+        cursoreffectselection.Width = 120
+        cursoreffectselection.Items.Add("Ball")
+        cursoreffectselection.Items.Add("Ripple")
+        cursoreffectnotif.VerticalAlignment = VerticalAlignment.Top
+        cursoreffectnotif.HorizontalAlignment = HorizontalAlignment.Left
+        cursoreffectnotif.Margin = New Thickness(10, 70, 0, 0)
+        cursoreffectnotif.Width = cursoreffect.Width - 20
+        cursoreffectnotif.FontSize = 10
+        cursoreffectnotif.TextWrapping = TextWrapping.Wrap
+        cursoreffectgrid.Children.Add(cursoreffectenable)
+        cursoreffectgrid.Children.Add(cursoreffectselectlabel)
+        cursoreffectgrid.Children.Add(cursoreffectselection)
+        cursoreffectgrid.Children.Add(cursoreffectnotif)
+        cursoreffect.Content = cursoreffectgrid
+        AddHandler cursoreffectenable.Click, AddressOf cursoreffectenable_Click
+        AddHandler cursoreffectselection.SelectionChanged, AddressOf cursoreffectselection_SelectedIndexChanged
     End Sub
 
 End Class

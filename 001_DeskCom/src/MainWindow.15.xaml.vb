@@ -71,7 +71,7 @@ Partial Public Class MainWindow
                 ' Only direct children are visited. A TextBlock or Label nested inside another
                 ' panel within these grids keeps its old colour. Items added to a grid after this
                 ' call are also not recoloured unless the method runs again.
-                For Each text In myappslistgrid.Children
+                For Each text As Object In myappslistgrid.Children
                     ' The type test comes before the late-bound call because the loop variable is
                     ' typed as Object. A child with no Foreground member, such as an Image or a
                     ' Shape, would raise an error at run time if it were not filtered out here.
@@ -87,7 +87,7 @@ Partial Public Class MainWindow
                 Next
                 ' This repeats the same direct-children pass for the folder list. The TextBlock
                 ' and Label filter is needed here for the same reason as above.
-                For Each text In myfolderlistgrid.Children
+                For Each text As Object In myfolderlistgrid.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.White)
                     ElseIf TypeOf text Is Label Then
@@ -96,7 +96,7 @@ Partial Public Class MainWindow
                 Next
                 ' This pass covers only the bar's immediate children. Named labels inside the bar
                 ' were already set above, and setting them again here is harmless.
-                For Each text In bar.Children
+                For Each text As Object In bar.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.White)
                     ElseIf TypeOf text Is Label Then
@@ -105,7 +105,7 @@ Partial Public Class MainWindow
                 Next
                 ' The help menu's direct children are recoloured here, so a new plain TextBlock or
                 ' Label placed directly in it needs no named line of its own.
-                For Each text In helpmenu.Children
+                For Each text As Object In helpmenu.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.White)
                     ElseIf TypeOf text Is Label Then
@@ -155,28 +155,28 @@ Partial Public Class MainWindow
                 copyhistoryenable.Foreground = New SolidColorBrush(Colors.Black)
                 ' The same four container passes as the white branch follow here, differing only
                 ' in the colour.
-                For Each text In myappslistgrid.Children
+                For Each text As Object In myappslistgrid.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     ElseIf TypeOf text Is Label Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     End If
                 Next
-                For Each text In myfolderlistgrid.Children
+                For Each text As Object In myfolderlistgrid.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     ElseIf TypeOf text Is Label Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     End If
                 Next
-                For Each text In bar.Children
+                For Each text As Object In bar.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     ElseIf TypeOf text Is Label Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     End If
                 Next
-                For Each text In helpmenu.Children
+                For Each text As Object In helpmenu.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Black)
                     ElseIf TypeOf text Is Label Then
@@ -231,28 +231,28 @@ Partial Public Class MainWindow
                 copyhistoryrecent3text.Foreground = New SolidColorBrush(Colors.Aqua)
                 copyhistoryenable.Foreground = New SolidColorBrush(Colors.Aqua)
                 ' These are the same four container passes again, using the aqua brush.
-                For Each text In myappslistgrid.Children
+                For Each text As Object In myappslistgrid.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     ElseIf TypeOf text Is Label Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     End If
                 Next
-                For Each text In myfolderlistgrid.Children
+                For Each text As Object In myfolderlistgrid.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     ElseIf TypeOf text Is Label Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     End If
                 Next
-                For Each text In bar.Children
+                For Each text As Object In bar.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     ElseIf TypeOf text Is Label Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     End If
                 Next
-                For Each text In helpmenu.Children
+                For Each text As Object In helpmenu.Children
                     If TypeOf text Is TextBlock Then
                         text.foreground = New SolidColorBrush(Colors.Aqua)
                     ElseIf TypeOf text Is Label Then

@@ -415,4 +415,177 @@ Partial Public Class MainWindow
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Builds the disappear list window: the explanation that translate sets, a name box with
+    ''' Browse and Add, the list that loadpreference fills and the delete button.
+    ''' </summary>
+    Public Sub createdisappear()
+        disappear.WindowStartupLocation = WindowStartupLocation.CenterScreen
+        disappear.Width = 400
+        disappear.Height = 400
+        disappear.ResizeMode = ResizeMode.NoResize
+        disappear.Title = "Disappear Mode"
+        disappear.Icon = Media.Imaging.BitmapFrame.Create(New Uri("pack://application:,,,/deskcom.ico"))
+        disappeargrid.VerticalAlignment = VerticalAlignment.Top
+        disappeargrid.HorizontalAlignment = HorizontalAlignment.Left
+        disappeargrid.Margin = New Thickness(0, 0, 0, 0)
+        disappeartext.VerticalAlignment = VerticalAlignment.Top
+        disappeartext.HorizontalAlignment = HorizontalAlignment.Left
+        disappeartext.Margin = New Thickness(10, 10, 0, 0)
+        disappeartext.Width = 360
+        disappeartext.Height = 120
+        disappeartext.TextWrapping = TextWrapping.Wrap
+        disappearpath.VerticalAlignment = VerticalAlignment.Top
+        disappearpath.HorizontalAlignment = HorizontalAlignment.Left
+        disappearpath.Margin = New Thickness(10, 140, 0, 0)
+        disappearpath.Width = 200
+        disappearpath.Height = 22
+        disappearbrowse.VerticalAlignment = VerticalAlignment.Top
+        disappearbrowse.HorizontalAlignment = HorizontalAlignment.Left
+        disappearbrowse.Margin = New Thickness(220, 140, 0, 0)
+        disappearbrowse.Width = 70
+        disappearbrowse.Height = 22
+        disappearbrowse.Content = "Browse"
+        disappearadd.VerticalAlignment = VerticalAlignment.Top
+        disappearadd.HorizontalAlignment = HorizontalAlignment.Left
+        disappearadd.Margin = New Thickness(300, 140, 0, 0)
+        disappearadd.Width = 70
+        disappearadd.Height = 22
+        disappearadd.Content = "Add"
+        disappearlist.VerticalAlignment = VerticalAlignment.Top
+        disappearlist.HorizontalAlignment = HorizontalAlignment.Left
+        disappearlist.Margin = New Thickness(10, 170, 0, 0)
+        disappearlist.Width = 360
+        disappearlist.Height = 150
+        disappeardelete.VerticalAlignment = VerticalAlignment.Top
+        disappeardelete.HorizontalAlignment = HorizontalAlignment.Left
+        disappeardelete.Margin = New Thickness(10, 330, 0, 0)
+        disappeardelete.Width = 150
+        disappeardelete.Height = 22
+        disappeardelete.Content = "Delete Selected Item"
+        disappeargrid.Children.Add(disappeartext)
+        disappeargrid.Children.Add(disappearpath)
+        disappeargrid.Children.Add(disappearbrowse)
+        disappeargrid.Children.Add(disappearadd)
+        disappeargrid.Children.Add(disappearlist)
+        disappeargrid.Children.Add(disappeardelete)
+        disappear.Content = disappeargrid
+        AddHandler disappearadd.Click, AddressOf disappearadd_Click
+        AddHandler disappearbrowse.Click, AddressOf disappearbrowse_Click
+        AddHandler disappeardelete.Click, AddressOf disappeardelete_Click
+        AddHandler disappear.Closing, AddressOf disappear_Closing
+    End Sub
+
+    ''' <summary>
+    ''' Builds the copy history panel: the enable box, the three recent slots that
+    ''' refreshcopyhistory fills, each with a Copy button whose Tag is the entry's file, the box
+    ''' with the last five copies, and Show All and Delete All. Show All opens a separate window
+    ''' with every entry. The timer that records new copies is set up here; loadpreference and the
+    ''' enable box start it.
+    ''' </summary>
+    Public Sub createcopyhistory()
+        copyhistory.Background = Me.Background
+        copyhistory.AllowsTransparency = True
+        copyhistory.Width = 300
+        copyhistory.Height = 260
+        copyhistory.Top = Me.Height
+        copyhistory.Opacity = 0
+        copyhistory.ResizeMode = ResizeMode.NoResize
+        copyhistory.WindowStyle = WindowStyle.None
+        copyhistory.ShowInTaskbar = False
+        copyhistory.Topmost = True
+        copyhistorygrid.VerticalAlignment = VerticalAlignment.Top
+        copyhistorygrid.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistorygrid.Width = copyhistory.Width
+        copyhistorygrid.Height = copyhistory.Height
+        copyhistorygrid.Margin = New Thickness(0, 0, 0, 0)
+        copyhistoryenable.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryenable.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryenable.Margin = New Thickness(10, 10, 0, 0)
+        copyhistoryenable.Content = "Enable Copy History"
+        copyhistoryenable.FontWeight = FontWeights.Bold
+        copyhistoryrecent.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent.Margin = New Thickness(0, 35, 0, 0)
+        copyhistoryrecent.Width = copyhistory.Width
+        copyhistoryrecent.Height = 100
+        copyhistoryrecentlabel.Margin = New Thickness(10, 0, 0, 0)
+        copyhistoryrecentlabel.Text = "Recent Copies"
+        copyhistoryrecentlabel.FontWeight = FontWeights.Bold
+        copyhistoryrecent.Children.Add(copyhistoryrecentlabel)
+        ' One row a slot, 25 apart: the date, the start of the text and the Copy button.
+        Dim dates() As TextBlock = {copyhistoryrecent1date, copyhistoryrecent2date, copyhistoryrecent3date}
+        Dim texts() As TextBlock = {copyhistoryrecent1text, copyhistoryrecent2text, copyhistoryrecent3text}
+        Dim copies() As Button = {copyhistoryrecent1copy, copyhistoryrecent2copy, copyhistoryrecent3copy}
+        For i As Integer = 0 To dates.Length - 1
+            dates(i).Margin = New Thickness(10, 22 + 25 * i, 0, 0)
+            dates(i).Width = 100
+            texts(i).Margin = New Thickness(115, 22 + 25 * i, 0, 0)
+            texts(i).Width = 110
+            copies(i).Margin = New Thickness(235, 20 + 25 * i, 0, 0)
+            copies(i).Width = 50
+            copies(i).Height = 20
+            copies(i).Content = "Copy"
+            For Each slotpart As FrameworkElement In New FrameworkElement() {dates(i), texts(i), copies(i)}
+                slotpart.VerticalAlignment = VerticalAlignment.Top
+                slotpart.HorizontalAlignment = HorizontalAlignment.Left
+                copyhistoryrecent.Children.Add(slotpart)
+            Next
+            AddHandler copies(i).Click, AddressOf copyhistorycopy_Click
+        Next
+        copyhistoryrecentcombine.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecentcombine.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecentcombine.Margin = New Thickness(0, 135, 0, 0)
+        copyhistoryrecentcombine.Width = copyhistory.Width
+        copyhistoryrecentcombine.Height = 90
+        copyhistoryrecentcombinelabel.Margin = New Thickness(10, 0, 0, 0)
+        copyhistoryrecentcombinelabel.Text = "Last Five Copies"
+        copyhistoryrecentcombinelabel.FontWeight = FontWeights.Bold
+        copyhistoryrecentcombinetextbox.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecentcombinetextbox.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecentcombinetextbox.Margin = New Thickness(10, 20, 0, 0)
+        copyhistoryrecentcombinetextbox.Width = copyhistory.Width - 20
+        copyhistoryrecentcombinetextbox.Height = 65
+        copyhistoryrecentcombinetextbox.IsReadOnly = True
+        copyhistoryrecentcombinetextbox.TextWrapping = TextWrapping.Wrap
+        copyhistoryrecentcombinetextbox.VerticalScrollBarVisibility = ScrollBarVisibility.Auto
+        copyhistoryrecentcombine.Children.Add(copyhistoryrecentcombinelabel)
+        copyhistoryrecentcombine.Children.Add(copyhistoryrecentcombinetextbox)
+        copyhistoryshowall.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryshowall.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryshowall.Margin = New Thickness(10, 230, 0, 0)
+        copyhistoryshowall.Width = 80
+        copyhistoryshowall.Content = "Show All"
+        copyhistorydelete.VerticalAlignment = VerticalAlignment.Top
+        copyhistorydelete.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistorydelete.Margin = New Thickness(100, 230, 0, 0)
+        copyhistorydelete.Width = 80
+        copyhistorydelete.Content = "Delete All"
+        copyhistorygrid.Children.Add(copyhistoryenable)
+        copyhistorygrid.Children.Add(copyhistoryrecent)
+        copyhistorygrid.Children.Add(copyhistoryrecentcombine)
+        copyhistorygrid.Children.Add(copyhistoryshowall)
+        copyhistorygrid.Children.Add(copyhistorydelete)
+        copyhistory.Content = copyhistorygrid
+        ' The clipboard is looked at once a second.
+        copyhistorytimer.Interval = TimeSpan.FromSeconds(1)
+        AddHandler copyhistorytimer.Tick, AddressOf copyhistorytimer_Tick
+        AddHandler copyhistoryenable.Click, AddressOf copyhistoryenable_Click
+        AddHandler copyhistoryshowall.Click, AddressOf copyhistoryshowall_Click
+        AddHandler copyhistorydelete.Click, AddressOf copyhistorydeleteall_Click
+
+        copyhistoryallhistory.WindowStartupLocation = WindowStartupLocation.CenterScreen
+        copyhistoryallhistory.Width = 400
+        copyhistoryallhistory.Height = 400
+        copyhistoryallhistory.Title = "Copy History"
+        copyhistoryallhistory.Icon = Media.Imaging.BitmapFrame.Create(New Uri("pack://application:,,,/deskcom.ico"))
+        copyhistoryallhistorytext.Margin = New Thickness(10, 10, 10, 10)
+        copyhistoryallhistorytext.IsReadOnly = True
+        copyhistoryallhistorytext.TextWrapping = TextWrapping.Wrap
+        copyhistoryallhistorytext.VerticalScrollBarVisibility = ScrollBarVisibility.Auto
+        copyhistoryallhistorygrid.Children.Add(copyhistoryallhistorytext)
+        copyhistoryallhistory.Content = copyhistoryallhistorygrid
+        AddHandler copyhistoryallhistory.Closing, AddressOf copyhistoryallhistory_Closing
+    End Sub
+
 End Class

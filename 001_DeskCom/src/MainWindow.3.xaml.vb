@@ -157,6 +157,7 @@ Partial Public Class MainWindow
         quicknotemenugrid.Children.Add(quicknotesaveastext)
         quicknote.Content = quicknotemenugrid
         AddHandler quicknotenew.MouseDown, AddressOf quicknotenew_MouseDown
+        AddHandler quicknoteopen.MouseDown, AddressOf quicknoteopen_MouseDown
         AddHandler quicknotesave.MouseDown, AddressOf quicknotesave_MouseDown
         AddHandler quicknotesaveas.MouseDown, AddressOf quicknotesaveas_MouseDown
         ' TextChanged fires on every edit, not only on commit. The handler can receive an empty
@@ -403,12 +404,12 @@ Partial Public Class MainWindow
         AddHandler multitype3.MouseLeave, AddressOf anylabel_MouseLeave
         AddHandler multitype4.MouseLeave, AddressOf anylabel_MouseLeave
         AddHandler multitype5.MouseLeave, AddressOf anylabel_MouseLeave
-        AddHandler multitype0.MouseDown, AddressOf multilabel0_MouseDown
-        AddHandler multitype1.MouseDown, AddressOf multilabel1_MouseDown
-        AddHandler multitype2.MouseDown, AddressOf multilabel2_MouseDown
-        AddHandler multitype3.MouseDown, AddressOf multilabel3_MouseDown
-        AddHandler multitype4.MouseDown, AddressOf multilabel4_MouseDown
-        AddHandler multitype5.MouseDown, AddressOf multilabel5_MouseDown
+        AddHandler multitype0.MouseDown, AddressOf multiwindowchoice_MouseDown
+        AddHandler multitype1.MouseDown, AddressOf multiwindowchoice_MouseDown
+        AddHandler multitype2.MouseDown, AddressOf multiwindowchoice_MouseDown
+        AddHandler multitype3.MouseDown, AddressOf multiwindowchoice_MouseDown
+        AddHandler multitype4.MouseDown, AddressOf multiwindowchoice_MouseDown
+        AddHandler multitype5.MouseDown, AddressOf multiwindowchoice_MouseDown
         window1.Interval = TimeSpan.FromMilliseconds(1)
         window2.Interval = TimeSpan.FromMilliseconds(1)
         window3.Interval = TimeSpan.FromMilliseconds(1)

@@ -10,11 +10,6 @@ Partial Public Class MainWindow
     Inherits Window
 
     'Needed to show Mouse Aura
-    ''' <summary>
-    ''' WS_EX_TRANSPARENT lets mouse input pass through to the windows underneath. It is applied
-    ''' through the GWL_EXSTYLE slot.
-    ''' </summary>
-    Private Const WS_EX_TRANSPARENT As Integer = &H20
     'Music
 
     'Extra

@@ -247,7 +247,7 @@ Partial Public Class MainWindow
                 itemspic1.Tag = myappsfoldergid.Count - 1
                 itemslabel1.Tag = myappsfoldergid.Count - 1
                 itemspic1.ContextMenu = myappsfoldercontextmenu
-                AddHandler itemspic1.MouseDown, AddressOf myappsfolder_MouseDown
+                AddHandler itemspic1.MouseDown, AddressOf myfolderlist_MouseDown
                 myappsleft = myappsleft + 60
             End If
         Next

@@ -116,7 +116,7 @@ Partial Public Class MainWindow
         ' Every file directly in Apps\ is emptied first, because the rewrite below only appends.
         ' Folder files stay as empty files, so folders with no entries survive. Files in
         ' Apps\Modif are not touched.
-        For Each val In IO.Directory.GetFiles(appData & "Apps\")
+        For Each val As String In IO.Directory.GetFiles(appData & "Apps\")
             Dim fileofapps As String = val
             Dim removeapps As New IO.StreamWriter(fileofapps)
             removeapps.Write("")
@@ -529,6 +529,158 @@ Partial Public Class MainWindow
             myappscurrentpath = sender.tag
             createmyappsitemcontextmenu()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' Builds the applications panel: a 400-wide window whose myappsgrid holds the scrolling list
+    ''' that loadmyapps fills, the up and down arrows, and a row of buttons below with their
+    ''' captions. Files dropped anywhere on the grid are added to the list.
+    ''' </summary>
+    Public Sub createmyapps()
+        myapps.Background = Me.Background
+        myapps.AllowsTransparency = True
+        myapps.Width = 400
+        myapps.Height = 290
+        myapps.Top = Me.Height
+        myapps.Opacity = 0
+        myapps.ResizeMode = Windows.ResizeMode.NoResize
+        myapps.WindowStyle = Windows.WindowStyle.None
+        myapps.ShowInTaskbar = False
+        myapps.Topmost = True
+        myappsgrid.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsgrid.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsgrid.Width = myapps.Width
+        myappsgrid.Height = myapps.Height
+        myappsgrid.Margin = New Thickness(0, 0, 0, 0)
+        ' A transparent brush, unlike none, lets drops on the empty parts of the grid arrive.
+        myappsgrid.Background = New Media.SolidColorBrush(Media.Colors.Transparent)
+        myappsgrid.AllowDrop = True
+        ' The list scrolls by 72 px a row inside myappscoregrid, which shows three rows and cuts
+        ' off the rest.
+        myappscoregrid.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappscoregrid.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappscoregrid.Width = myapps.Width
+        myappscoregrid.Height = 216
+        myappscoregrid.Margin = New Thickness(0, 0, 0, 0)
+        myappscoregrid.ClipToBounds = True
+        myappslistgrid.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappslistgrid.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappslistgrid.Margin = New Thickness(0, 0, 0, 0)
+        myappscoregrid.Children.Add(myappslistgrid)
+        myappscoregrid.Children.Add(myfolderlistgrid)
+        ' Added first, so the arrows and buttons stay above the list.
+        myappsgrid.Children.Add(myappscoregrid)
+        myappsuparrow.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/uparrow.png"))
+        myappsdownarrow.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/downarrow.png"))
+        myappsaddfile.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/addfile.png"))
+        myappsaddfolder.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/addfolder.png"))
+        myappsbackfolder.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/back.png"))
+        myappsclearall.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/clearall.png"))
+        ' The arrows sit at the right edge of the list, one at its top and one at its bottom.
+        Dim arrows() As Image = {myappsuparrow, myappsdownarrow}
+        For i As Integer = 0 To arrows.Length - 1
+            arrows(i).VerticalAlignment = Windows.VerticalAlignment.Top
+            arrows(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
+            arrows(i).Margin = New Thickness(myapps.Width - 30, (myappscoregrid.Height - 20) * i, 0, 0)
+            arrows(i).Width = 20
+            arrows(i).Height = 20
+            arrows(i).Cursor = Cursors.Hand
+            myappsgrid.Children.Add(arrows(i))
+        Next
+        ' The buttons stand 50 apart under the list, each with its caption below it. Back takes
+        ' the place of Add Folder while a folder is open.
+        Dim buttons() As Image = {myappsaddfile, myappsaddfolder, myappsbackfolder, myappsclearall}
+        Dim captions() As TextBlock = {myappsaddfilelabel, myappsaddfolderlabel, myappsbackfolderlabel, myappsclearalllabel}
+        Dim buttonleft() As Integer = {10, 60, 60, 110}
+        For i As Integer = 0 To buttons.Length - 1
+            buttons(i).VerticalAlignment = Windows.VerticalAlignment.Top
+            buttons(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
+            buttons(i).Margin = New Thickness(buttonleft(i) + 10, myappscoregrid.Height + 6, 0, 0)
+            buttons(i).Width = 30
+            buttons(i).Height = 30
+            buttons(i).Cursor = Cursors.Hand
+            captions(i).VerticalAlignment = Windows.VerticalAlignment.Top
+            captions(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
+            captions(i).Margin = New Thickness(buttonleft(i), myappscoregrid.Height + 38, 0, 0)
+            captions(i).Width = 50
+            captions(i).Height = 30
+            captions(i).FontSize = 9
+            captions(i).FontWeight = FontWeights.Bold
+            captions(i).TextAlignment = TextAlignment.Center
+            myappsgrid.Children.Add(buttons(i))
+            myappsgrid.Children.Add(captions(i))
+        Next
+        myapps.Content = myappsgrid
+        AddHandler myappsaddfile.MouseDown, AddressOf myappsaddfile_MouseDown
+        AddHandler myappsaddfolder.MouseDown, AddressOf myappsaddfolder_MouseDown
+        AddHandler myappsbackfolder.MouseDown, AddressOf myappsbackfolder_MouseDown
+        AddHandler myappsclearall.MouseDown, AddressOf myappsclearall_MouseDown
+        AddHandler myappsuparrow.MouseDown, AddressOf myappsuparrow_MouseDown
+        AddHandler myappsdownarrow.MouseDown, AddressOf myappsdownarrow_MouseDown
+        AddHandler myappsgrid.DragEnter, AddressOf myappsgrid_DragEnter
+        AddHandler myappsgrid.Drop, AddressOf myappsgrid_DragDrop
+    End Sub
+
+    ''' <summary>
+    ''' Fills the menu that loadmyapps gives every app icon. A right click on an icon builds it
+    ''' again, so it always shows the current language.
+    ''' </summary>
+    Public Sub createmyappsitemcontextmenu()
+        Dim myappsitemrename As New MenuItem
+        Dim myappsitemchangepic As New MenuItem
+        Dim myappsitemdefaultpic As New MenuItem
+        Dim myappsitemdelete As New MenuItem
+        If languages = "indonesia" Then
+            myappsitemrename.Header = "Ubah Nama"
+            myappsitemchangepic.Header = "Ubah Gambar"
+            myappsitemdefaultpic.Header = "Gambar Bawaan"
+            myappsitemdelete.Header = "Hapus"
+        Else
+            myappsitemrename.Header = "Rename"
+            myappsitemchangepic.Header = "Change Picture"
+            myappsitemdefaultpic.Header = "Default Picture"
+            myappsitemdelete.Header = "Delete"
+        End If
+        AddHandler myappsitemrename.Click, AddressOf myappsitemrename_Click
+        AddHandler myappsitemchangepic.Click, AddressOf myappsitemchangepic_Click
+        AddHandler myappsitemdefaultpic.Click, AddressOf myappsitemdefaultpic_Click
+        AddHandler myappsitemdelete.Click, AddressOf myappsitemdelete_Click
+        myappsitemcontextmenu.Items.Clear()
+        myappsitemcontextmenu.Items.Add(myappsitemrename)
+        myappsitemcontextmenu.Items.Add(myappsitemchangepic)
+        myappsitemcontextmenu.Items.Add(myappsitemdefaultpic)
+        myappsitemcontextmenu.Items.Add(myappsitemdelete)
+    End Sub
+
+    ''' <summary>
+    ''' Fills the menu that loadmyapps gives every folder icon, built again on each right click
+    ''' like the app menu. Its items act on targetfolder.
+    ''' </summary>
+    Public Sub createmyappsfoldercontextmenu()
+        Dim myappsfolderrename As New MenuItem
+        Dim myappsfolderchangepicture As New MenuItem
+        Dim myappsfolderdefaultpic As New MenuItem
+        Dim myappsfolderdelete As New MenuItem
+        If languages = "indonesia" Then
+            myappsfolderrename.Header = "Ubah Nama"
+            myappsfolderchangepicture.Header = "Ubah Gambar"
+            myappsfolderdefaultpic.Header = "Gambar Bawaan"
+            myappsfolderdelete.Header = "Hapus"
+        Else
+            myappsfolderrename.Header = "Rename"
+            myappsfolderchangepicture.Header = "Change Picture"
+            myappsfolderdefaultpic.Header = "Default Picture"
+            myappsfolderdelete.Header = "Delete"
+        End If
+        AddHandler myappsfolderrename.Click, AddressOf myappsfolderrename_Click
+        AddHandler myappsfolderchangepicture.Click, AddressOf myappsfolderchangepicture_Click
+        AddHandler myappsfolderdefaultpic.Click, AddressOf myappsfolderdefaultpic_Click
+        AddHandler myappsfolderdelete.Click, AddressOf myappsfolderdelete_Click
+        myappsfoldercontextmenu.Items.Clear()
+        myappsfoldercontextmenu.Items.Add(myappsfolderrename)
+        myappsfoldercontextmenu.Items.Add(myappsfolderchangepicture)
+        myappsfoldercontextmenu.Items.Add(myappsfolderdefaultpic)
+        myappsfoldercontextmenu.Items.Add(myappsfolderdelete)
     End Sub
 
 End Class

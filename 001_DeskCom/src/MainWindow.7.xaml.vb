@@ -604,5 +604,71 @@ Partial Public Class MainWindow
         mousehoverme(themecolor, sender)
     End Sub
 
+    ''' <summary>
+    ''' Builds the general menu: a 150-wide panel with one row for each shortcut, an icon and its
+    ''' label, each row 30 px below the one before. Like the other panels it starts just below the
+    ''' bar at zero opacity.
+    ''' </summary>
+    Public Sub createpersonal()
+        personal.Background = Me.Background
+        personal.AllowsTransparency = True
+        personal.Width = 150
+        personal.Height = 280
+        personal.Top = Me.Height
+        personal.Opacity = 0
+        personal.ResizeMode = Windows.ResizeMode.NoResize
+        personal.WindowStyle = Windows.WindowStyle.None
+        personal.ShowInTaskbar = False
+        personal.Topmost = True
+        personalgrid.VerticalAlignment = Windows.VerticalAlignment.Top
+        personalgrid.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        personalgrid.Width = personal.Width
+        personalgrid.Height = personal.Height
+        personalgrid.Margin = New Thickness(0, 0, 0, 0)
+        explorerpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/explorer.png"))
+        controlpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/control.png"))
+        notepadpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/notepad.png"))
+        calculatorpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/calculator.png"))
+        paintpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/paint.png"))
+        settingspic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/settings.png"))
+        helppic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/help.png"))
+        aboutpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/about.png"))
+        exitpic.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/exit.png"))
+        ' translate names the settings, help, about and exit labels.
+        explorerlabel.Content = "Explorer"
+        controllabel.Content = "Control Panel"
+        notepadlabel.Content = "Notepad"
+        calculatorlabel.Content = "Calculator"
+        paintlabel.Content = "Paint"
+        Dim pics() As Controls.Image = {explorerpic, controlpic, notepadpic, calculatorpic, paintpic, settingspic, helppic, aboutpic, exitpic}
+        Dim labels() As Label = {explorerlabel, controllabel, notepadlabel, calculatorlabel, paintlabel, settingslabel, helplabel, aboutlabel, exitlabel}
+        Dim handlers() As MouseButtonEventHandler = {AddressOf personalexplorer_MouseDown, AddressOf personalcontrol_MouseDown, AddressOf personalnotepad_MouseDown,
+            AddressOf personalcalculator_MouseDown, AddressOf personalpaint_MouseDown, AddressOf personalsettings_MouseDown,
+            AddressOf personalhelp_MouseDown, AddressOf personalabout_MouseDown, AddressOf personalexit_MouseDown}
+        ' Row i has its icon at top 10 + 30 * i and its label beside it; both start the same
+        ' shortcut.
+        For i As Integer = 0 To pics.Length - 1
+            pics(i).VerticalAlignment = Windows.VerticalAlignment.Top
+            pics(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
+            pics(i).Margin = New Thickness(10, 10 + 30 * i, 0, 0)
+            pics(i).Width = 20
+            pics(i).Height = 20
+            pics(i).Cursor = Cursors.Hand
+            labels(i).VerticalAlignment = Windows.VerticalAlignment.Top
+            labels(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
+            labels(i).Margin = New Thickness(35, 7 + 30 * i, 0, 0)
+            labels(i).Width = personal.Width - 35
+            labels(i).Height = 26
+            labels(i).FontWeight = FontWeights.Bold
+            labels(i).Cursor = Cursors.Hand
+            personalgrid.Children.Add(pics(i))
+            personalgrid.Children.Add(labels(i))
+            AddHandler pics(i).MouseDown, handlers(i)
+            AddHandler labels(i).MouseDown, handlers(i)
+            AddHandler labels(i).MouseMove, AddressOf anylabel_MouseMove
+            AddHandler labels(i).MouseLeave, AddressOf anylabel_MouseLeave
+        Next
+        personal.Content = personalgrid
+    End Sub
 
 End Class

@@ -9,17 +9,6 @@ Partial Public Class MainWindow
 
 #Region "声明变量"
 
-    ''' <summary>
-    ''' Handles are kept as Integer here, in the lists and in the current fields, so all comparisons
-    ''' use the same form.
-    ''' </summary>
-    Private Declare Function GetForegroundWindow Lib "user32" () As Integer '获取活动窗口
-    ''' <summary>
-    ''' The A aliases count in ANSI characters, so the length and the buffer size below are ANSI
-    ''' character counts.
-    ''' </summary>
-    Private Declare Function GetWindowTextLength Lib "user32" Alias "GetWindowTextLengthA" (ByVal hwnd As Integer) As Integer
-    Private Declare Function GetWindowText Lib "user32" Alias "GetWindowTextA" (ByVal hwnd As Integer, ByVal lpString As String, ByVal cch As Integer) As Integer
 
 
 #End Region

@@ -265,4 +265,102 @@ Partial Public Class MainWindow
 
 #End Region
 
+    ''' <summary>
+    ''' Starts the program: a WPF application that runs the bar and ends when the bar closes.
+    ''' </summary>
+    <STAThread>
+    Public Shared Sub Main()
+        Dim app As New Application
+        app.ShutdownMode = ShutdownMode.OnMainWindowClose
+        app.Run(New MainWindow)
+    End Sub
+
+    ''' <summary>
+    ''' Builds the bar in code. The window itself is mainbar and bar is its content: the logo at the
+    ''' left, the menu labels side by side, and minimise all and close all at the right end. Each
+    ''' label's left margin is where its panel opens.
+    ''' </summary>
+    Private Sub InitializeComponent()
+        mainbar = Me
+        Title = "Fentenor Deskcom"
+        Icon = Media.Imaging.BitmapFrame.Create(New Uri("pack://application:,,,/deskcom.ico"))
+        WindowStyle = WindowStyle.None
+        ' Needed for the bar's opacity to take effect.
+        AllowsTransparency = True
+        ResizeMode = ResizeMode.NoResize
+        ShowInTaskbar = False
+        Topmost = True
+        bar = New Grid
+        Content = bar
+
+        ' The logo sits at the left edge, minimise all and close all at the right end.
+        logo = New Image
+        logo.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/deskcom.ico"))
+        logo.Width = 20
+        logo.Height = 20
+        logo.VerticalAlignment = VerticalAlignment.Top
+        logo.HorizontalAlignment = HorizontalAlignment.Left
+        minall = New Image
+        minall.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/minall.png"))
+        minall.Width = 20
+        minall.Height = 20
+        minall.VerticalAlignment = VerticalAlignment.Top
+        minall.HorizontalAlignment = HorizontalAlignment.Right
+        minall.Margin = New Thickness(0, 0, 25, 0)
+        minall.Cursor = Cursors.Hand
+        closeall = New Image
+        closeall.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/closeall.png"))
+        closeall.Width = 20
+        closeall.Height = 20
+        closeall.VerticalAlignment = VerticalAlignment.Top
+        closeall.HorizontalAlignment = HorizontalAlignment.Right
+        closeall.Cursor = Cursors.Hand
+        bar.Children.Add(logo)
+        bar.Children.Add(minall)
+        bar.Children.Add(closeall)
+
+        ' translate names the personal, apps, music and cursor effect labels.
+        personallabel = New Label
+        myappslabel = New Label
+        multilabel = New Label
+        multilabel.Content = "Multiwindow"
+        quicklabel = New Label
+        quicklabel.Content = "Quick Note"
+        sslabel = New Label
+        sslabel.Content = "Screenshot"
+        musiclabel = New Label
+        cursoreffectlabel = New Label
+        copyhistorylabel = New Label
+        copyhistorylabel.Content = "Copy History"
+        ' The labels stand 100 apart after the logo, so the panels open at 30, 130, 230 and so on.
+        Dim labelleft As Integer = 30
+        For Each menulabel As Label In New Label() {personallabel, myappslabel, multilabel, quicklabel, sslabel, musiclabel, cursoreffectlabel, copyhistorylabel}
+            menulabel.VerticalAlignment = VerticalAlignment.Top
+            menulabel.HorizontalAlignment = HorizontalAlignment.Left
+            menulabel.Margin = New Thickness(labelleft, 0, 0, 0)
+            menulabel.Width = 100
+            menulabel.Height = 20
+            menulabel.Padding = New Thickness(0)
+            menulabel.HorizontalContentAlignment = HorizontalAlignment.Center
+            menulabel.VerticalContentAlignment = VerticalAlignment.Center
+            menulabel.FontWeight = FontWeights.Bold
+            menulabel.Cursor = Cursors.Hand
+            bar.Children.Add(menulabel)
+            labelleft += 100
+        Next
+
+        ' The other labels are handed on through their Handles clauses.
+        AddHandler musiclabel.MouseDown, AddressOf musiclabel_MouseDown
+        AddHandler musiclabel.MouseMove, AddressOf musiclabel_MouseMove
+        AddHandler musiclabel.MouseLeave, AddressOf musiclabel_MouseLeave
+        AddHandler cursoreffectlabel.MouseDown, AddressOf cursoreffectlabel_MouseDown
+        AddHandler cursoreffectlabel.MouseMove, AddressOf cursoreffectlabel_MouseMove
+        AddHandler cursoreffectlabel.MouseLeave, AddressOf cursoreffectlabel_MouseLeave
+        AddHandler copyhistorylabel.MouseDown, AddressOf copyhistorylabel_MouseDown
+        AddHandler copyhistorylabel.MouseMove, AddressOf copyhistorylabel_MouseMove
+        AddHandler copyhistorylabel.MouseLeave, AddressOf copyhistorylabel_MouseLeave
+        AddHandler minall.MouseDown, AddressOf minall_MouseDown
+        AddHandler closeall.MouseDown, AddressOf closeall_MouseDown
+    End Sub
+
 End Class
