@@ -250,6 +250,7 @@ Partial Public Class MainWindow
                             width3 = screenwidth - width1
                             left3 = width1
                             multihorizontal.Width = screenwidth - multivertical.Left
+                            multihorizontal.Left = multivertical.Left
                         ElseIf multimode = 5 Then
                             width1 = multivertical.Left
                             width3 = screenwidth - width1

@@ -182,6 +182,17 @@ Partial Public Class MainWindow
                     widthAnimation.To = 400
                     widthAnimation.Duration = New Duration(TimeSpan.FromSeconds(0.5))
                     quicknote.BeginAnimation(Window.WidthProperty, widthAnimation)
+                    ' The note fades in and its grid slides back from -150, as from the label.
+                    Dim anm As New ThicknessAnimation
+                    anm.From = New Thickness(-150, 0, 0, 0)
+                    anm.To = New Thickness(0, 0, 0, 0)
+                    anm.Duration = New Duration(TimeSpan.FromSeconds(0.5))
+                    quicknotegrid.BeginAnimation(Window.MarginProperty, anm)
+                    Dim anm2 As New DoubleAnimation
+                    anm2.From = 0.1
+                    anm2.To = 0.9
+                    anm2.Duration = New Duration(TimeSpan.FromSeconds(0.5))
+                    quicknote.BeginAnimation(Window.OpacityProperty, anm2)
                     quicknote.Left = quicklabel.Margin.Left
                     isquicknote = True
                 End If
@@ -256,9 +267,9 @@ Partial Public Class MainWindow
         windowprocessid = 0
         foregrounditem = GetForegroundWindow()
         ' The process lookup runs only when the foreground window changes, not on every tick.
-        If hwndnow <> foregrounditem Then
-            hwndnow = foregrounditem
-            GetWindowThreadProcessId(hwndnow, windowprocessid)
+        If autohidehwnd <> foregrounditem Then
+            autohidehwnd = foregrounditem
+            GetWindowThreadProcessId(autohidehwnd, windowprocessid)
             Dim proc As Process = Process.GetProcessById(windowprocessid)
             foregrndprocessname = proc.ProcessName + ".exe"
             isdisappear = False

@@ -610,15 +610,18 @@ Partial Public Class MainWindow
 
     ''' <summary>
     ''' Lists each album folder under appData + "Music\" in both the player's combo and the album
-    ''' manager's list, in the same order, so one index names the same album in both.
+    ''' manager's list, in the same order, so one index names the same album in both. The player's
+    ''' album is selected again when it is still listed, so its queue is rebuilt.
     ''' </summary>
     Sub loadmusic()
+        Dim playeralbum As Object = musicplayeralbum.SelectedItem
         musicplayeralbum.Items.Clear()
         albumalbumlist.Items.Clear()
         For Each albumfolder As String In Directory.GetDirectories(appData + "Music\")
             musicplayeralbum.Items.Add(namain(albumfolder))
             albumalbumlist.Items.Add(namain(albumfolder))
         Next
+        If musicplayeralbum.Items.Contains(playeralbum) Then musicplayeralbum.SelectedItem = playeralbum
     End Sub
 
 End Class

@@ -232,6 +232,7 @@ Partial Public Class MainWindow
     Private Sub copyhistoryenable_Click(sender As Object, e As System.EventArgs)
         If copyhistoryenable.IsChecked = True Then
             copyhistorytimer.Start()
+            iscopyhistoryenable = True
             ' The text already on the clipboard is marked as seen so it is not saved when
             ' recording starts.
             copyhistorylastcopy = Clipboard.GetText
@@ -242,6 +243,7 @@ Partial Public Class MainWindow
 
         Else
             copyhistorytimer.Stop()
+            iscopyhistoryenable = False
             Dim objWriter200 As New System.IO.StreamWriter(appData & "Settings\" & "copyhistory.txt")
             objWriter200.Write("0")
             objWriter200.Close()

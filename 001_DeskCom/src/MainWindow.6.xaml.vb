@@ -250,10 +250,10 @@ Partial Public Class MainWindow
             targetmargin = targetfolder.Margin
             If myappsfoldertopnow > -myappsfoldertoptotal Then
                 myappsfoldertopnow -= 1
+                myappsdownarrow.Visibility = Windows.Visibility.Visible
                 If myappsfoldertopnow <= -myappsfoldertoptotal Then
                     myappsdownarrow.Visibility = Windows.Visibility.Collapsed
                 End If
-                myappsdownarrow.Visibility = Windows.Visibility.Visible
             Else
                 myappsdownarrow.Visibility = Windows.Visibility.Collapsed
             End If
@@ -330,10 +330,10 @@ Partial Public Class MainWindow
         If confirmation = vbYes Then
             Try
                 ' The whole Apps tree is deleted, including Apps\Modif, so renames and custom
-                ' pictures are lost as well. Apps is then recreated so later writers can append to
-                ' it.
+                ' pictures are lost as well. Apps, Apps\Modif and Apps\Modif\Folder are then
+                ' recreated so later writers can append to them.
                 IO.Directory.Delete(appData & "Apps", True)
-                IO.Directory.CreateDirectory(appData & "Apps")
+                IO.Directory.CreateDirectory(appData & "Apps\Modif\Folder")
                 loadmyapps()
             Catch ex As Exception
                 If languages = "indonesia" Then

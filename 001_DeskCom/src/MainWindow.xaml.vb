@@ -57,6 +57,8 @@ Partial Public Class MainWindow
 
     '---------Autohide-------
     Public isautohide As Boolean
+    ' The last foreground window that autohide looked at; hwndnow is Multiwindow's own.
+    Public autohidehwnd As Integer
     '-------------------------
 
     '---------Soundeffect-------
