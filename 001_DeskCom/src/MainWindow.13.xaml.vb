@@ -512,19 +512,88 @@ Partial Public Class MainWindow
         helpmenu.MinHeight = helpmenuscroll.Height
         ' translate names the other items.
         helpmenudisappear.Text = "Disappear Mode"
-        Dim items() As TextBlock = {helpmenuintro, helpmenufeatures, helpmenugeneral, helpmenuapps, helpmenumultiwindow, helpmenumusicplayer, helpmenusettings, helpmenuhotkey, helpmenudisappear}
-        Dim topics() As String = {"intro", "features", "general", "apps", "multiwindow", "musicplayer", "settings", "hotkey", "disappear"}
-        For i As Integer = 0 To items.Length - 1
-            items(i).Tag = topics(i)
-            items(i).VerticalAlignment = VerticalAlignment.Top
-            items(i).HorizontalAlignment = HorizontalAlignment.Left
-            items(i).Margin = New Thickness(10, 10 + 30 * i, 0, 0)
-            items(i).FontSize = 14
-            items(i).FontWeight = FontWeights.Bold
-            items(i).Cursor = Cursors.Hand
-            helpmenu.Children.Add(items(i))
-            AddHandler items(i).MouseDown, AddressOf helpmenu_MouseDown
-        Next
+        ' Each item is tagged with its topic for showhelp, 30 px below the one before.
+        helpmenuintro.Tag = "intro"
+        helpmenuintro.VerticalAlignment = VerticalAlignment.Top
+        helpmenuintro.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenuintro.Margin = New Thickness(10, 10, 0, 0)
+        helpmenuintro.FontSize = 14
+        helpmenuintro.FontWeight = FontWeights.Bold
+        helpmenuintro.Cursor = Cursors.Hand
+        helpmenufeatures.Tag = "features"
+        helpmenufeatures.VerticalAlignment = VerticalAlignment.Top
+        helpmenufeatures.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenufeatures.Margin = New Thickness(10, 40, 0, 0)
+        helpmenufeatures.FontSize = 14
+        helpmenufeatures.FontWeight = FontWeights.Bold
+        helpmenufeatures.Cursor = Cursors.Hand
+        helpmenugeneral.Tag = "general"
+        helpmenugeneral.VerticalAlignment = VerticalAlignment.Top
+        helpmenugeneral.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenugeneral.Margin = New Thickness(10, 70, 0, 0)
+        helpmenugeneral.FontSize = 14
+        helpmenugeneral.FontWeight = FontWeights.Bold
+        helpmenugeneral.Cursor = Cursors.Hand
+        helpmenuapps.Tag = "apps"
+        helpmenuapps.VerticalAlignment = VerticalAlignment.Top
+        helpmenuapps.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenuapps.Margin = New Thickness(10, 100, 0, 0)
+        helpmenuapps.FontSize = 14
+        helpmenuapps.FontWeight = FontWeights.Bold
+        helpmenuapps.Cursor = Cursors.Hand
+        helpmenumultiwindow.Tag = "multiwindow"
+        helpmenumultiwindow.VerticalAlignment = VerticalAlignment.Top
+        helpmenumultiwindow.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenumultiwindow.Margin = New Thickness(10, 130, 0, 0)
+        helpmenumultiwindow.FontSize = 14
+        helpmenumultiwindow.FontWeight = FontWeights.Bold
+        helpmenumultiwindow.Cursor = Cursors.Hand
+        helpmenumusicplayer.Tag = "musicplayer"
+        helpmenumusicplayer.VerticalAlignment = VerticalAlignment.Top
+        helpmenumusicplayer.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenumusicplayer.Margin = New Thickness(10, 160, 0, 0)
+        helpmenumusicplayer.FontSize = 14
+        helpmenumusicplayer.FontWeight = FontWeights.Bold
+        helpmenumusicplayer.Cursor = Cursors.Hand
+        helpmenusettings.Tag = "settings"
+        helpmenusettings.VerticalAlignment = VerticalAlignment.Top
+        helpmenusettings.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenusettings.Margin = New Thickness(10, 190, 0, 0)
+        helpmenusettings.FontSize = 14
+        helpmenusettings.FontWeight = FontWeights.Bold
+        helpmenusettings.Cursor = Cursors.Hand
+        helpmenuhotkey.Tag = "hotkey"
+        helpmenuhotkey.VerticalAlignment = VerticalAlignment.Top
+        helpmenuhotkey.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenuhotkey.Margin = New Thickness(10, 220, 0, 0)
+        helpmenuhotkey.FontSize = 14
+        helpmenuhotkey.FontWeight = FontWeights.Bold
+        helpmenuhotkey.Cursor = Cursors.Hand
+        helpmenudisappear.Tag = "disappear"
+        helpmenudisappear.VerticalAlignment = VerticalAlignment.Top
+        helpmenudisappear.HorizontalAlignment = HorizontalAlignment.Left
+        helpmenudisappear.Margin = New Thickness(10, 250, 0, 0)
+        helpmenudisappear.FontSize = 14
+        helpmenudisappear.FontWeight = FontWeights.Bold
+        helpmenudisappear.Cursor = Cursors.Hand
+        helpmenu.Children.Add(helpmenuintro)
+        helpmenu.Children.Add(helpmenufeatures)
+        helpmenu.Children.Add(helpmenugeneral)
+        helpmenu.Children.Add(helpmenuapps)
+        helpmenu.Children.Add(helpmenumultiwindow)
+        helpmenu.Children.Add(helpmenumusicplayer)
+        helpmenu.Children.Add(helpmenusettings)
+        helpmenu.Children.Add(helpmenuhotkey)
+        helpmenu.Children.Add(helpmenudisappear)
+        AddHandler helpmenuintro.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenufeatures.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenugeneral.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenuapps.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenumultiwindow.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenumusicplayer.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenusettings.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenuhotkey.MouseDown, AddressOf helpmenu_MouseDown
+        AddHandler helpmenudisappear.MouseDown, AddressOf helpmenu_MouseDown
         helpmenuscroll.Content = helpmenu
         helpcontentscroll.VerticalAlignment = VerticalAlignment.Top
         helpcontentscroll.HorizontalAlignment = HorizontalAlignment.Left

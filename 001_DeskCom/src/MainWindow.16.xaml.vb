@@ -516,25 +516,60 @@ Partial Public Class MainWindow
         copyhistoryrecentlabel.FontWeight = FontWeights.Bold
         copyhistoryrecent.Children.Add(copyhistoryrecentlabel)
         ' One row a slot, 25 apart: the date, the start of the text and the Copy button.
-        Dim dates() As TextBlock = {copyhistoryrecent1date, copyhistoryrecent2date, copyhistoryrecent3date}
-        Dim texts() As TextBlock = {copyhistoryrecent1text, copyhistoryrecent2text, copyhistoryrecent3text}
-        Dim copies() As Button = {copyhistoryrecent1copy, copyhistoryrecent2copy, copyhistoryrecent3copy}
-        For i As Integer = 0 To dates.Length - 1
-            dates(i).Margin = New Thickness(10, 22 + 25 * i, 0, 0)
-            dates(i).Width = 100
-            texts(i).Margin = New Thickness(115, 22 + 25 * i, 0, 0)
-            texts(i).Width = 110
-            copies(i).Margin = New Thickness(235, 20 + 25 * i, 0, 0)
-            copies(i).Width = 50
-            copies(i).Height = 20
-            copies(i).Content = "Copy"
-            For Each slotpart As FrameworkElement In New FrameworkElement() {dates(i), texts(i), copies(i)}
-                slotpart.VerticalAlignment = VerticalAlignment.Top
-                slotpart.HorizontalAlignment = HorizontalAlignment.Left
-                copyhistoryrecent.Children.Add(slotpart)
-            Next
-            AddHandler copies(i).Click, AddressOf copyhistorycopy_Click
-        Next
+        copyhistoryrecent1date.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent1date.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent1date.Margin = New Thickness(10, 22, 0, 0)
+        copyhistoryrecent1date.Width = 100
+        copyhistoryrecent1text.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent1text.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent1text.Margin = New Thickness(115, 22, 0, 0)
+        copyhistoryrecent1text.Width = 110
+        copyhistoryrecent1copy.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent1copy.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent1copy.Margin = New Thickness(235, 20, 0, 0)
+        copyhistoryrecent1copy.Width = 50
+        copyhistoryrecent1copy.Height = 20
+        copyhistoryrecent1copy.Content = "Copy"
+        copyhistoryrecent2date.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent2date.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent2date.Margin = New Thickness(10, 47, 0, 0)
+        copyhistoryrecent2date.Width = 100
+        copyhistoryrecent2text.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent2text.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent2text.Margin = New Thickness(115, 47, 0, 0)
+        copyhistoryrecent2text.Width = 110
+        copyhistoryrecent2copy.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent2copy.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent2copy.Margin = New Thickness(235, 45, 0, 0)
+        copyhistoryrecent2copy.Width = 50
+        copyhistoryrecent2copy.Height = 20
+        copyhistoryrecent2copy.Content = "Copy"
+        copyhistoryrecent3date.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent3date.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent3date.Margin = New Thickness(10, 72, 0, 0)
+        copyhistoryrecent3date.Width = 100
+        copyhistoryrecent3text.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent3text.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent3text.Margin = New Thickness(115, 72, 0, 0)
+        copyhistoryrecent3text.Width = 110
+        copyhistoryrecent3copy.VerticalAlignment = VerticalAlignment.Top
+        copyhistoryrecent3copy.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistoryrecent3copy.Margin = New Thickness(235, 70, 0, 0)
+        copyhistoryrecent3copy.Width = 50
+        copyhistoryrecent3copy.Height = 20
+        copyhistoryrecent3copy.Content = "Copy"
+        copyhistoryrecent.Children.Add(copyhistoryrecent1date)
+        copyhistoryrecent.Children.Add(copyhistoryrecent1text)
+        copyhistoryrecent.Children.Add(copyhistoryrecent1copy)
+        copyhistoryrecent.Children.Add(copyhistoryrecent2date)
+        copyhistoryrecent.Children.Add(copyhistoryrecent2text)
+        copyhistoryrecent.Children.Add(copyhistoryrecent2copy)
+        copyhistoryrecent.Children.Add(copyhistoryrecent3date)
+        copyhistoryrecent.Children.Add(copyhistoryrecent3text)
+        copyhistoryrecent.Children.Add(copyhistoryrecent3copy)
+        AddHandler copyhistoryrecent1copy.Click, AddressOf copyhistorycopy_Click
+        AddHandler copyhistoryrecent2copy.Click, AddressOf copyhistorycopy_Click
+        AddHandler copyhistoryrecent3copy.Click, AddressOf copyhistorycopy_Click
         copyhistoryrecentcombine.VerticalAlignment = VerticalAlignment.Top
         copyhistoryrecentcombine.HorizontalAlignment = HorizontalAlignment.Left
         copyhistoryrecentcombine.Margin = New Thickness(0, 135, 0, 0)

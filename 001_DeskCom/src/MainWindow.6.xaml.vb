@@ -577,39 +577,86 @@ Partial Public Class MainWindow
         myappsbackfolder.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/back.png"))
         myappsclearall.Source = New Media.Imaging.BitmapImage(New Uri("pack://application:,,,/clearall.png"))
         ' The arrows sit at the right edge of the list, one at its top and one at its bottom.
-        Dim arrows() As Image = {myappsuparrow, myappsdownarrow}
-        For i As Integer = 0 To arrows.Length - 1
-            arrows(i).VerticalAlignment = Windows.VerticalAlignment.Top
-            arrows(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
-            arrows(i).Margin = New Thickness(myapps.Width - 30, (myappscoregrid.Height - 20) * i, 0, 0)
-            arrows(i).Width = 20
-            arrows(i).Height = 20
-            arrows(i).Cursor = Cursors.Hand
-            myappsgrid.Children.Add(arrows(i))
-        Next
+        myappsuparrow.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsuparrow.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsuparrow.Margin = New Thickness(myapps.Width - 30, 0, 0, 0)
+        myappsuparrow.Width = 20
+        myappsuparrow.Height = 20
+        myappsuparrow.Cursor = Cursors.Hand
+        myappsdownarrow.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsdownarrow.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsdownarrow.Margin = New Thickness(myapps.Width - 30, myappscoregrid.Height - 20, 0, 0)
+        myappsdownarrow.Width = 20
+        myappsdownarrow.Height = 20
+        myappsdownarrow.Cursor = Cursors.Hand
         ' The buttons stand 50 apart under the list, each with its caption below it. Back takes
         ' the place of Add Folder while a folder is open.
-        Dim buttons() As Image = {myappsaddfile, myappsaddfolder, myappsbackfolder, myappsclearall}
-        Dim captions() As TextBlock = {myappsaddfilelabel, myappsaddfolderlabel, myappsbackfolderlabel, myappsclearalllabel}
-        Dim buttonleft() As Integer = {10, 60, 60, 110}
-        For i As Integer = 0 To buttons.Length - 1
-            buttons(i).VerticalAlignment = Windows.VerticalAlignment.Top
-            buttons(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
-            buttons(i).Margin = New Thickness(buttonleft(i) + 10, myappscoregrid.Height + 6, 0, 0)
-            buttons(i).Width = 30
-            buttons(i).Height = 30
-            buttons(i).Cursor = Cursors.Hand
-            captions(i).VerticalAlignment = Windows.VerticalAlignment.Top
-            captions(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
-            captions(i).Margin = New Thickness(buttonleft(i), myappscoregrid.Height + 38, 0, 0)
-            captions(i).Width = 50
-            captions(i).Height = 30
-            captions(i).FontSize = 9
-            captions(i).FontWeight = FontWeights.Bold
-            captions(i).TextAlignment = TextAlignment.Center
-            myappsgrid.Children.Add(buttons(i))
-            myappsgrid.Children.Add(captions(i))
-        Next
+        myappsaddfile.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsaddfile.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsaddfile.Margin = New Thickness(20, myappscoregrid.Height + 6, 0, 0)
+        myappsaddfile.Width = 30
+        myappsaddfile.Height = 30
+        myappsaddfile.Cursor = Cursors.Hand
+        myappsaddfilelabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsaddfilelabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsaddfilelabel.Margin = New Thickness(10, myappscoregrid.Height + 38, 0, 0)
+        myappsaddfilelabel.Width = 50
+        myappsaddfilelabel.Height = 30
+        myappsaddfilelabel.FontSize = 9
+        myappsaddfilelabel.FontWeight = FontWeights.Bold
+        myappsaddfilelabel.TextAlignment = TextAlignment.Center
+        myappsaddfolder.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsaddfolder.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsaddfolder.Margin = New Thickness(70, myappscoregrid.Height + 6, 0, 0)
+        myappsaddfolder.Width = 30
+        myappsaddfolder.Height = 30
+        myappsaddfolder.Cursor = Cursors.Hand
+        myappsaddfolderlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsaddfolderlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsaddfolderlabel.Margin = New Thickness(60, myappscoregrid.Height + 38, 0, 0)
+        myappsaddfolderlabel.Width = 50
+        myappsaddfolderlabel.Height = 30
+        myappsaddfolderlabel.FontSize = 9
+        myappsaddfolderlabel.FontWeight = FontWeights.Bold
+        myappsaddfolderlabel.TextAlignment = TextAlignment.Center
+        myappsbackfolder.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsbackfolder.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsbackfolder.Margin = New Thickness(70, myappscoregrid.Height + 6, 0, 0)
+        myappsbackfolder.Width = 30
+        myappsbackfolder.Height = 30
+        myappsbackfolder.Cursor = Cursors.Hand
+        myappsbackfolderlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsbackfolderlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsbackfolderlabel.Margin = New Thickness(60, myappscoregrid.Height + 38, 0, 0)
+        myappsbackfolderlabel.Width = 50
+        myappsbackfolderlabel.Height = 30
+        myappsbackfolderlabel.FontSize = 9
+        myappsbackfolderlabel.FontWeight = FontWeights.Bold
+        myappsbackfolderlabel.TextAlignment = TextAlignment.Center
+        myappsclearall.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsclearall.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsclearall.Margin = New Thickness(120, myappscoregrid.Height + 6, 0, 0)
+        myappsclearall.Width = 30
+        myappsclearall.Height = 30
+        myappsclearall.Cursor = Cursors.Hand
+        myappsclearalllabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        myappsclearalllabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        myappsclearalllabel.Margin = New Thickness(110, myappscoregrid.Height + 38, 0, 0)
+        myappsclearalllabel.Width = 50
+        myappsclearalllabel.Height = 30
+        myappsclearalllabel.FontSize = 9
+        myappsclearalllabel.FontWeight = FontWeights.Bold
+        myappsclearalllabel.TextAlignment = TextAlignment.Center
+        myappsgrid.Children.Add(myappsuparrow)
+        myappsgrid.Children.Add(myappsdownarrow)
+        myappsgrid.Children.Add(myappsaddfile)
+        myappsgrid.Children.Add(myappsaddfilelabel)
+        myappsgrid.Children.Add(myappsaddfolder)
+        myappsgrid.Children.Add(myappsaddfolderlabel)
+        myappsgrid.Children.Add(myappsbackfolder)
+        myappsgrid.Children.Add(myappsbackfolderlabel)
+        myappsgrid.Children.Add(myappsclearall)
+        myappsgrid.Children.Add(myappsclearalllabel)
         myapps.Content = myappsgrid
         AddHandler myappsaddfile.MouseDown, AddressOf myappsaddfile_MouseDown
         AddHandler myappsaddfolder.MouseDown, AddressOf myappsaddfolder_MouseDown

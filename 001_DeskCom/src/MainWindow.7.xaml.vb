@@ -640,35 +640,180 @@ Partial Public Class MainWindow
         notepadlabel.Content = "Notepad"
         calculatorlabel.Content = "Calculator"
         paintlabel.Content = "Paint"
-        Dim pics() As Controls.Image = {explorerpic, controlpic, notepadpic, calculatorpic, paintpic, settingspic, helppic, aboutpic, exitpic}
-        Dim labels() As Label = {explorerlabel, controllabel, notepadlabel, calculatorlabel, paintlabel, settingslabel, helplabel, aboutlabel, exitlabel}
-        Dim handlers() As MouseButtonEventHandler = {AddressOf personalexplorer_MouseDown, AddressOf personalcontrol_MouseDown, AddressOf personalnotepad_MouseDown,
-            AddressOf personalcalculator_MouseDown, AddressOf personalpaint_MouseDown, AddressOf personalsettings_MouseDown,
-            AddressOf personalhelp_MouseDown, AddressOf personalabout_MouseDown, AddressOf personalexit_MouseDown}
-        ' Row i has its icon at top 10 + 30 * i and its label beside it; both start the same
-        ' shortcut.
-        For i As Integer = 0 To pics.Length - 1
-            pics(i).VerticalAlignment = Windows.VerticalAlignment.Top
-            pics(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
-            pics(i).Margin = New Thickness(10, 10 + 30 * i, 0, 0)
-            pics(i).Width = 20
-            pics(i).Height = 20
-            pics(i).Cursor = Cursors.Hand
-            labels(i).VerticalAlignment = Windows.VerticalAlignment.Top
-            labels(i).HorizontalAlignment = Windows.HorizontalAlignment.Left
-            labels(i).Margin = New Thickness(35, 7 + 30 * i, 0, 0)
-            labels(i).Width = personal.Width - 35
-            labels(i).Height = 26
-            labels(i).FontWeight = FontWeights.Bold
-            labels(i).Cursor = Cursors.Hand
-            personalgrid.Children.Add(pics(i))
-            personalgrid.Children.Add(labels(i))
-            AddHandler pics(i).MouseDown, handlers(i)
-            AddHandler labels(i).MouseDown, handlers(i)
-            AddHandler labels(i).MouseMove, AddressOf anylabel_MouseMove
-            AddHandler labels(i).MouseLeave, AddressOf anylabel_MouseLeave
-        Next
+        ' Row by row, 30 px apart: the icon at left 10 and its label beside it, and both start
+        ' the same shortcut.
+        explorerpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        explorerpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        explorerpic.Margin = New Thickness(10, 10, 0, 0)
+        explorerpic.Width = 20
+        explorerpic.Height = 20
+        explorerpic.Cursor = Cursors.Hand
+        explorerlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        explorerlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        explorerlabel.Margin = New Thickness(35, 7, 0, 0)
+        explorerlabel.Width = personal.Width - 35
+        explorerlabel.Height = 26
+        explorerlabel.FontWeight = FontWeights.Bold
+        explorerlabel.Cursor = Cursors.Hand
+        controlpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        controlpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        controlpic.Margin = New Thickness(10, 40, 0, 0)
+        controlpic.Width = 20
+        controlpic.Height = 20
+        controlpic.Cursor = Cursors.Hand
+        controllabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        controllabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        controllabel.Margin = New Thickness(35, 37, 0, 0)
+        controllabel.Width = personal.Width - 35
+        controllabel.Height = 26
+        controllabel.FontWeight = FontWeights.Bold
+        controllabel.Cursor = Cursors.Hand
+        notepadpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        notepadpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        notepadpic.Margin = New Thickness(10, 70, 0, 0)
+        notepadpic.Width = 20
+        notepadpic.Height = 20
+        notepadpic.Cursor = Cursors.Hand
+        notepadlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        notepadlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        notepadlabel.Margin = New Thickness(35, 67, 0, 0)
+        notepadlabel.Width = personal.Width - 35
+        notepadlabel.Height = 26
+        notepadlabel.FontWeight = FontWeights.Bold
+        notepadlabel.Cursor = Cursors.Hand
+        calculatorpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        calculatorpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        calculatorpic.Margin = New Thickness(10, 100, 0, 0)
+        calculatorpic.Width = 20
+        calculatorpic.Height = 20
+        calculatorpic.Cursor = Cursors.Hand
+        calculatorlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        calculatorlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        calculatorlabel.Margin = New Thickness(35, 97, 0, 0)
+        calculatorlabel.Width = personal.Width - 35
+        calculatorlabel.Height = 26
+        calculatorlabel.FontWeight = FontWeights.Bold
+        calculatorlabel.Cursor = Cursors.Hand
+        paintpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        paintpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        paintpic.Margin = New Thickness(10, 130, 0, 0)
+        paintpic.Width = 20
+        paintpic.Height = 20
+        paintpic.Cursor = Cursors.Hand
+        paintlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        paintlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        paintlabel.Margin = New Thickness(35, 127, 0, 0)
+        paintlabel.Width = personal.Width - 35
+        paintlabel.Height = 26
+        paintlabel.FontWeight = FontWeights.Bold
+        paintlabel.Cursor = Cursors.Hand
+        settingspic.VerticalAlignment = Windows.VerticalAlignment.Top
+        settingspic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        settingspic.Margin = New Thickness(10, 160, 0, 0)
+        settingspic.Width = 20
+        settingspic.Height = 20
+        settingspic.Cursor = Cursors.Hand
+        settingslabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        settingslabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        settingslabel.Margin = New Thickness(35, 157, 0, 0)
+        settingslabel.Width = personal.Width - 35
+        settingslabel.Height = 26
+        settingslabel.FontWeight = FontWeights.Bold
+        settingslabel.Cursor = Cursors.Hand
+        helppic.VerticalAlignment = Windows.VerticalAlignment.Top
+        helppic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        helppic.Margin = New Thickness(10, 190, 0, 0)
+        helppic.Width = 20
+        helppic.Height = 20
+        helppic.Cursor = Cursors.Hand
+        helplabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        helplabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        helplabel.Margin = New Thickness(35, 187, 0, 0)
+        helplabel.Width = personal.Width - 35
+        helplabel.Height = 26
+        helplabel.FontWeight = FontWeights.Bold
+        helplabel.Cursor = Cursors.Hand
+        aboutpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        aboutpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        aboutpic.Margin = New Thickness(10, 220, 0, 0)
+        aboutpic.Width = 20
+        aboutpic.Height = 20
+        aboutpic.Cursor = Cursors.Hand
+        aboutlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        aboutlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        aboutlabel.Margin = New Thickness(35, 217, 0, 0)
+        aboutlabel.Width = personal.Width - 35
+        aboutlabel.Height = 26
+        aboutlabel.FontWeight = FontWeights.Bold
+        aboutlabel.Cursor = Cursors.Hand
+        exitpic.VerticalAlignment = Windows.VerticalAlignment.Top
+        exitpic.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        exitpic.Margin = New Thickness(10, 250, 0, 0)
+        exitpic.Width = 20
+        exitpic.Height = 20
+        exitpic.Cursor = Cursors.Hand
+        exitlabel.VerticalAlignment = Windows.VerticalAlignment.Top
+        exitlabel.HorizontalAlignment = Windows.HorizontalAlignment.Left
+        exitlabel.Margin = New Thickness(35, 247, 0, 0)
+        exitlabel.Width = personal.Width - 35
+        exitlabel.Height = 26
+        exitlabel.FontWeight = FontWeights.Bold
+        exitlabel.Cursor = Cursors.Hand
+        personalgrid.Children.Add(explorerpic)
+        personalgrid.Children.Add(explorerlabel)
+        personalgrid.Children.Add(controlpic)
+        personalgrid.Children.Add(controllabel)
+        personalgrid.Children.Add(notepadpic)
+        personalgrid.Children.Add(notepadlabel)
+        personalgrid.Children.Add(calculatorpic)
+        personalgrid.Children.Add(calculatorlabel)
+        personalgrid.Children.Add(paintpic)
+        personalgrid.Children.Add(paintlabel)
+        personalgrid.Children.Add(settingspic)
+        personalgrid.Children.Add(settingslabel)
+        personalgrid.Children.Add(helppic)
+        personalgrid.Children.Add(helplabel)
+        personalgrid.Children.Add(aboutpic)
+        personalgrid.Children.Add(aboutlabel)
+        personalgrid.Children.Add(exitpic)
+        personalgrid.Children.Add(exitlabel)
         personal.Content = personalgrid
+        AddHandler explorerpic.MouseDown, AddressOf personalexplorer_MouseDown
+        AddHandler controlpic.MouseDown, AddressOf personalcontrol_MouseDown
+        AddHandler notepadpic.MouseDown, AddressOf personalnotepad_MouseDown
+        AddHandler calculatorpic.MouseDown, AddressOf personalcalculator_MouseDown
+        AddHandler paintpic.MouseDown, AddressOf personalpaint_MouseDown
+        AddHandler settingspic.MouseDown, AddressOf personalsettings_MouseDown
+        AddHandler helppic.MouseDown, AddressOf personalhelp_MouseDown
+        AddHandler aboutpic.MouseDown, AddressOf personalabout_MouseDown
+        AddHandler exitpic.MouseDown, AddressOf personalexit_MouseDown
+        AddHandler explorerlabel.MouseDown, AddressOf personalexplorer_MouseDown
+        AddHandler controllabel.MouseDown, AddressOf personalcontrol_MouseDown
+        AddHandler notepadlabel.MouseDown, AddressOf personalnotepad_MouseDown
+        AddHandler calculatorlabel.MouseDown, AddressOf personalcalculator_MouseDown
+        AddHandler paintlabel.MouseDown, AddressOf personalpaint_MouseDown
+        AddHandler settingslabel.MouseDown, AddressOf personalsettings_MouseDown
+        AddHandler helplabel.MouseDown, AddressOf personalhelp_MouseDown
+        AddHandler aboutlabel.MouseDown, AddressOf personalabout_MouseDown
+        AddHandler exitlabel.MouseDown, AddressOf personalexit_MouseDown
+        AddHandler explorerlabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler controllabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler notepadlabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler calculatorlabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler paintlabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler settingslabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler helplabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler aboutlabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler exitlabel.MouseMove, AddressOf anylabel_MouseMove
+        AddHandler explorerlabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler controllabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler notepadlabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler calculatorlabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler paintlabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler settingslabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler helplabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler aboutlabel.MouseLeave, AddressOf anylabel_MouseLeave
+        AddHandler exitlabel.MouseLeave, AddressOf anylabel_MouseLeave
     End Sub
 
 End Class

@@ -335,21 +335,94 @@ Partial Public Class MainWindow
         copyhistorylabel = New Label
         copyhistorylabel.Content = "Copy History"
         ' The labels stand 100 apart after the logo, so the panels open at 30, 130, 230 and so on.
-        Dim labelleft As Integer = 30
-        For Each menulabel As Label In New Label() {personallabel, myappslabel, multilabel, quicklabel, sslabel, musiclabel, cursoreffectlabel, copyhistorylabel}
-            menulabel.VerticalAlignment = VerticalAlignment.Top
-            menulabel.HorizontalAlignment = HorizontalAlignment.Left
-            menulabel.Margin = New Thickness(labelleft, 0, 0, 0)
-            menulabel.Width = 100
-            menulabel.Height = 20
-            menulabel.Padding = New Thickness(0)
-            menulabel.HorizontalContentAlignment = HorizontalAlignment.Center
-            menulabel.VerticalContentAlignment = VerticalAlignment.Center
-            menulabel.FontWeight = FontWeights.Bold
-            menulabel.Cursor = Cursors.Hand
-            bar.Children.Add(menulabel)
-            labelleft += 100
-        Next
+        personallabel.VerticalAlignment = VerticalAlignment.Top
+        personallabel.HorizontalAlignment = HorizontalAlignment.Left
+        personallabel.Margin = New Thickness(30, 0, 0, 0)
+        personallabel.Width = 100
+        personallabel.Height = 20
+        personallabel.Padding = New Thickness(0)
+        personallabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        personallabel.VerticalContentAlignment = VerticalAlignment.Center
+        personallabel.FontWeight = FontWeights.Bold
+        personallabel.Cursor = Cursors.Hand
+        myappslabel.VerticalAlignment = VerticalAlignment.Top
+        myappslabel.HorizontalAlignment = HorizontalAlignment.Left
+        myappslabel.Margin = New Thickness(130, 0, 0, 0)
+        myappslabel.Width = 100
+        myappslabel.Height = 20
+        myappslabel.Padding = New Thickness(0)
+        myappslabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        myappslabel.VerticalContentAlignment = VerticalAlignment.Center
+        myappslabel.FontWeight = FontWeights.Bold
+        myappslabel.Cursor = Cursors.Hand
+        multilabel.VerticalAlignment = VerticalAlignment.Top
+        multilabel.HorizontalAlignment = HorizontalAlignment.Left
+        multilabel.Margin = New Thickness(230, 0, 0, 0)
+        multilabel.Width = 100
+        multilabel.Height = 20
+        multilabel.Padding = New Thickness(0)
+        multilabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        multilabel.VerticalContentAlignment = VerticalAlignment.Center
+        multilabel.FontWeight = FontWeights.Bold
+        multilabel.Cursor = Cursors.Hand
+        quicklabel.VerticalAlignment = VerticalAlignment.Top
+        quicklabel.HorizontalAlignment = HorizontalAlignment.Left
+        quicklabel.Margin = New Thickness(330, 0, 0, 0)
+        quicklabel.Width = 100
+        quicklabel.Height = 20
+        quicklabel.Padding = New Thickness(0)
+        quicklabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        quicklabel.VerticalContentAlignment = VerticalAlignment.Center
+        quicklabel.FontWeight = FontWeights.Bold
+        quicklabel.Cursor = Cursors.Hand
+        sslabel.VerticalAlignment = VerticalAlignment.Top
+        sslabel.HorizontalAlignment = HorizontalAlignment.Left
+        sslabel.Margin = New Thickness(430, 0, 0, 0)
+        sslabel.Width = 100
+        sslabel.Height = 20
+        sslabel.Padding = New Thickness(0)
+        sslabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        sslabel.VerticalContentAlignment = VerticalAlignment.Center
+        sslabel.FontWeight = FontWeights.Bold
+        sslabel.Cursor = Cursors.Hand
+        musiclabel.VerticalAlignment = VerticalAlignment.Top
+        musiclabel.HorizontalAlignment = HorizontalAlignment.Left
+        musiclabel.Margin = New Thickness(530, 0, 0, 0)
+        musiclabel.Width = 100
+        musiclabel.Height = 20
+        musiclabel.Padding = New Thickness(0)
+        musiclabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        musiclabel.VerticalContentAlignment = VerticalAlignment.Center
+        musiclabel.FontWeight = FontWeights.Bold
+        musiclabel.Cursor = Cursors.Hand
+        cursoreffectlabel.VerticalAlignment = VerticalAlignment.Top
+        cursoreffectlabel.HorizontalAlignment = HorizontalAlignment.Left
+        cursoreffectlabel.Margin = New Thickness(630, 0, 0, 0)
+        cursoreffectlabel.Width = 100
+        cursoreffectlabel.Height = 20
+        cursoreffectlabel.Padding = New Thickness(0)
+        cursoreffectlabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        cursoreffectlabel.VerticalContentAlignment = VerticalAlignment.Center
+        cursoreffectlabel.FontWeight = FontWeights.Bold
+        cursoreffectlabel.Cursor = Cursors.Hand
+        copyhistorylabel.VerticalAlignment = VerticalAlignment.Top
+        copyhistorylabel.HorizontalAlignment = HorizontalAlignment.Left
+        copyhistorylabel.Margin = New Thickness(730, 0, 0, 0)
+        copyhistorylabel.Width = 100
+        copyhistorylabel.Height = 20
+        copyhistorylabel.Padding = New Thickness(0)
+        copyhistorylabel.HorizontalContentAlignment = HorizontalAlignment.Center
+        copyhistorylabel.VerticalContentAlignment = VerticalAlignment.Center
+        copyhistorylabel.FontWeight = FontWeights.Bold
+        copyhistorylabel.Cursor = Cursors.Hand
+        bar.Children.Add(personallabel)
+        bar.Children.Add(myappslabel)
+        bar.Children.Add(multilabel)
+        bar.Children.Add(quicklabel)
+        bar.Children.Add(sslabel)
+        bar.Children.Add(musiclabel)
+        bar.Children.Add(cursoreffectlabel)
+        bar.Children.Add(copyhistorylabel)
 
         ' The other labels are handed on through their Handles clauses.
         AddHandler musiclabel.MouseDown, AddressOf musiclabel_MouseDown
