@@ -1,6 +1,7 @@
 ' Runs the built autoupdater.exe with mono under Xvfb (DISPLAY is set by xvfb-run), in a
 ' temporary app folder and home, against the stand-in update server in stubs/, and answers
-' its dialogs with xdotool as a user would.
+' its dialogs with xdotool as a user would. The updater trusts the server's certificate
+' through the temporary home's Mono certificate store.
 Public Class UpdaterTests
     Implements IDisposable
 
@@ -21,7 +22,7 @@ Public Class UpdaterTests
     End Function
 
     Sub New()
-        Assert.False(PortOpen(), "port 80 is taken: stop the stand-in server before the tests")
+        Assert.False(PortOpen(), "port 443 is taken: stop the stand-in server before the tests")
         Directory.CreateDirectory(app)
         Directory.CreateDirectory(Path.Combine(config, "Deskcom"))
         For Each f In Directory.GetFiles(Path.Combine(Root, "bin"))
@@ -49,6 +50,41 @@ Public Class UpdaterTests
                     Return p.HasExited
                 End Function, "the updater did not finish")
         Assert.Equal(File.ReadAllBytes(Path.Combine(Served, "DeskCom.exe")), File.ReadAllBytes(app & "DeskCom.exe"))
+    End Sub
+
+    <Fact>
+    Sub SlowAnswerIsNoTimeout()
+        StartServer()
+        Dim p = StartUpdater()
+        Dim box = WaitWindow(Question)
+        ' The connection timeout is 100 ticks of one second; the server has answered.
+        Dim sw = Stopwatch.StartNew()
+        Do While sw.Elapsed.TotalSeconds < 105
+            Assert.False(p.HasExited, "the updater closed while asking")
+            Assert.Equal("", Window("Fail to Update"))
+            Threading.Thread.Sleep(1000)
+        Loop
+        Xdo("windowfocus " & box & " key Return sleep 2")
+        WaitFor(Function()
+                    Dim err = Window("autoupdater")
+                    If err <> "" Then Xdo("windowfocus " & err & " key Return")
+                    Return p.HasExited
+                End Function, "the updater did not finish")
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Served, "DeskCom.exe")), File.ReadAllBytes(app & "DeskCom.exe"))
+    End Sub
+
+    <Fact>
+    Sub FailedDownloadKeepsTheOldBar()
+        StartServer()
+        Dim p = StartUpdater()
+        Dim box = WaitWindow(Question)
+        server.Kill()
+        server.WaitForExit()
+        Xdo("windowfocus " & box & " key Return sleep 2")
+        ' The download error, not the connection problem of the version check.
+        Xdo("windowfocus " & WaitWindow("autoupdater") & " key Return")
+        WaitFor(Function() p.HasExited, "the updater did not close")
+        Assert.Equal("old bar", File.ReadAllText(app & "DeskCom.exe"))
     End Sub
 
     <Fact>
@@ -95,6 +131,12 @@ Public Class UpdaterTests
         server.BeginErrorReadLine()
         server.BeginOutputReadLine()
         WaitFor(AddressOf PortOpen, "the stand-in server did not start")
+        Dim trust As New ProcessStartInfo("cert-sync", "--user " & Path.Combine(Root, "stubs", "stand-in.crt")) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        trust.EnvironmentVariables("XDG_CONFIG_HOME") = config
+        Using c = Process.Start(trust)
+            c.StandardOutput.ReadToEnd()
+            c.WaitForExit()
+        End Using
     End Sub
 
     Function Requests() As String()
@@ -115,7 +157,7 @@ Public Class UpdaterTests
 
     Shared Function PortOpen() As Boolean
         Try
-            Using c As New Net.Sockets.TcpClient("127.0.0.1", 80)
+            Using c As New Net.Sockets.TcpClient("127.0.0.1", 443)
                 Return True
             End Using
         Catch ex As Exception
