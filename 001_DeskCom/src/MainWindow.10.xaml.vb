@@ -562,10 +562,15 @@ Partial Public Class MainWindow
             Try
                 ' False means any existing file is overwritten rather than appended to.
                 My.Computer.FileSystem.WriteAllText(saveFileDialog1.FileName, isi, False)
-                ' The path is recorded only after a successful write. A failed write shows nothing
+                ' The path is recorded only after a successful write. A failed write shows an error
                 ' and keeps the previous path.
                 quicknotefilepath = saveFileDialog1.FileName
             Catch ex As Exception
+                If languages = "indonesia" Then
+                    MsgBox("Tidak dapat menyimpan ke lokasi ini.", vbCritical, "Kesalahan Menyimpan Quick Note")
+                Else
+                    MsgBox("Something went wrong when saving to this location.", vbCritical, "Error saving Quick Note")
+                End If
             End Try
         End If
     End Sub

@@ -69,6 +69,7 @@ Partial Public Class MainWindow
         Dim bmp As New System.Drawing.Bitmap(My.Computer.Screen.Bounds.Width, My.Computer.Screen.Bounds.Height)
         Dim gr As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(bmp)
         gr.CopyFromScreen(New System.Drawing.Point(0, 0), New System.Drawing.Point(0, 0), sz)
+        gr.Dispose()
         If isautosavess = False Then
             Dim saveFileDialog = New Microsoft.Win32.SaveFileDialog()
             saveFileDialog.DefaultExt = "png"
@@ -77,7 +78,15 @@ Partial Public Class MainWindow
 
             ' If the dialog is cancelled, the capture is dropped.
             If saveFileDialog.ShowDialog() = True Then
-                bmp.Save(saveFileDialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                Try
+                    bmp.Save(saveFileDialog.FileName, System.Drawing.Imaging.ImageFormat.Png)
+                Catch ex As Exception
+                    If languages = "indonesia" Then
+                        showmessenger("Screenshot tidak dapat disimpan")
+                    Else
+                        showmessenger("The Screenshot cannot be saved")
+                    End If
+                End Try
             End If
         Else
             Dim x As String = settingsautosavesspath.Text
@@ -92,8 +101,7 @@ Partial Public Class MainWindow
                     i = i + 1
                     f = x + "\Screenshot" + i + ".png"
                 Loop While File.Exists(f)
-                ' Any failure to save, such as a bad folder, is swallowed, so no message is shown
-                ' at all.
+                ' A failure to save, such as a bad folder, is told in the same notice.
                 bmp.Save(f, System.Drawing.Imaging.ImageFormat.Png)
                 If languages = "indonesia" Then
                     showmessenger("Screenshot telah disimpan")
@@ -101,9 +109,14 @@ Partial Public Class MainWindow
                     showmessenger("The Screenshot has been saved")
                 End If
             Catch ex As Exception
-
+                If languages = "indonesia" Then
+                    showmessenger("Screenshot tidak dapat disimpan")
+                Else
+                    showmessenger("The Screenshot cannot be saved")
+                End If
             End Try
         End If
+        bmp.Dispose()
     End Sub
     'Hotkey Detector
     Private Sub hotkeydetect_Tick(ByVal sender As Object, ByVal e As EventArgs)

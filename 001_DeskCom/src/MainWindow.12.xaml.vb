@@ -301,7 +301,7 @@ Partial Public Class MainWindow
         Try
             ' Only exceptions thrown while setting the source or starting playback reach this
             ' handler.
-            mplayer.Source = New Uri(path, UriKind.Relative)
+            mplayer.Source = New Uri(path, UriKind.Absolute)
             mplayer.Play()
             musicplayersong.Text = namains(path)
             showmessenger(musicplayersong.Text)
@@ -457,11 +457,12 @@ Partial Public Class MainWindow
         Else
             musicplayercurrent = 0
         End If
-        playmusic(musicplayerlist(musicplayercurrent))
+        If musicplayerlist.Count > 0 Then playmusic(musicplayerlist(musicplayercurrent))
     End Sub
 
     Private Sub albumaddmusic_Click(sender As Object, e As RoutedEventArgs)
         Dim tempindex As Integer = albumalbumlist.SelectedIndex
+        Dim playerindex As Integer = musicplayeralbum.SelectedIndex
         ' With no selection the test also fails, because VB compares Nothing as equal to an empty
         ' string.
         If albumalbumlist.SelectedItem <> "" Then
@@ -471,14 +472,14 @@ Partial Public Class MainWindow
 
             If dlg.ShowDialog = True Then
 
-                Try
-                    For Each temp As String In dlg.FileNames
-                        ' A copy overwrites any file of the same name in the album. All copies
-                        ' share one Try, so one failure skips the files after it.
+                For Each temp As String In dlg.FileNames
+                    Try
+                        ' A copy overwrites any file of the same name in the album. Each copy has
+                        ' its own Try, so one failure does not skip the files after it.
                         My.Computer.FileSystem.CopyFile(temp, appData + "Music\" & albumalbumlist.SelectedItem & "\" & namain(temp), True)
-                    Next
-                Catch ex As Exception
-                End Try
+                    Catch ex As Exception
+                    End Try
+                Next
 
             End If
 
@@ -489,10 +490,10 @@ Partial Public Class MainWindow
         End If
 
         albumalbumlist.SelectedIndex = tempindex
-        ' Both album lists are restored to the same saved index, so they must hold the albums in
-        ' the same order. musicresume is still True here, so this selection change refreshes the
-        ' track list without restarting playback.
-        musicplayeralbum.SelectedIndex = tempindex
+        ' Each album list gets its own saved index back, so the player stays on the album it
+        ' plays. musicresume is still True here, so a selection change refreshes the track list
+        ' without restarting playback.
+        musicplayeralbum.SelectedIndex = playerindex
         ' The flag is cleared only after both selections are restored. Clearing it earlier would
         ' let the album change stop and restart the player.
         musicresume = False
@@ -500,6 +501,7 @@ Partial Public Class MainWindow
 
     Private Sub albumdeletemusic_Click(sender As Object, e As RoutedEventArgs)
         Dim tempindex As Integer = albumalbumlist.SelectedIndex
+        Dim playerindex As Integer = musicplayeralbum.SelectedIndex
 
         If albumalbumlist.SelectedItem <> "" Then
             ' Song entries are listed without the .mp3 extension, so it is added back to find the
@@ -527,6 +529,8 @@ Partial Public Class MainWindow
             End Try
 
             Try
+                ' A loaded track that is paused or stopped still holds its file, so it is closed.
+                If mplayer.Source IsNot Nothing AndAlso mplayer.Source.LocalPath = targetfile Then mplayer.Close()
                 File.Delete(targetfile)
                 loadmusic()
             Catch ex As Exception
@@ -535,7 +539,7 @@ Partial Public Class MainWindow
         End If
 
         albumalbumlist.SelectedIndex = tempindex
-        musicplayeralbum.SelectedIndex = tempindex
+        musicplayeralbum.SelectedIndex = playerindex
         musicresume = False
     End Sub
 
@@ -603,6 +607,7 @@ Partial Public Class MainWindow
                 loadmusic()
                 musicresume = False
             Catch ex As Exception
+                musicresume = False
             End Try
         End If
 

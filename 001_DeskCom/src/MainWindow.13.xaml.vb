@@ -471,8 +471,12 @@ Partial Public Class MainWindow
                 ' processes without a titled main window are skipped.
                 If Not _proc.MainWindowTitle = String.Empty Then
                     ' Kill ends the process immediately instead of asking its windows to close, so
-                    ' those programs get no chance to prompt or save.
-                    _proc.Kill()
+                    ' those programs get no chance to prompt or save. One that can't be ended, such
+                    ' as an elevated or already exiting one, is skipped.
+                    Try
+                        _proc.Kill()
+                    Catch ex As Exception
+                    End Try
                 End If
             Next
         End If

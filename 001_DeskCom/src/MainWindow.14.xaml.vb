@@ -89,9 +89,10 @@ Partial Public Class MainWindow
                     ' lets clicks on the aura window reach whatever lies beneath.
                     SetWindowLong((New WindowInteropHelper(mouseaura).Handle), GWL_EXSTYLE, GetWindowLong(New WindowInteropHelper(mouseaura).Handle, GWL_EXSTYLE) Or WS_EX_TRANSPARENT)
                     ' The window is offset by 50 in each direction, so its point 50,50 sits on the
-                    ' pointer.
-                    mouseaura.Top = System.Windows.Forms.Control.MousePosition.Y - 50
-                    mouseaura.Left = System.Windows.Forms.Control.MousePosition.X - 50
+                    ' pointer. The pointer's screen pixels are turned into the window's units first.
+                    Dim aurapos As Point = PresentationSource.FromVisual(mouseaura).CompositionTarget.TransformFromDevice.Transform(New Point(System.Windows.Forms.Control.MousePosition.X, System.Windows.Forms.Control.MousePosition.Y))
+                    mouseaura.Top = aurapos.Y - 50
+                    mouseaura.Left = aurapos.X - 50
                     Helper.RemoveFromAltTab(New WindowInteropHelper(mouseaura).Handle)
                     mouseauraplayer.Start()
             End Select

@@ -204,7 +204,7 @@ Partial Public Class MainWindow
                 Dim data As String = "" & Now.Day & "/" & Now.Month & "/" & Now.Year & ", " & Now.Hour & ":" & Now.Minute & ""
                 ' Entry layout is the date on the first line and the clipboard text on the rest;
                 ' the readers below depend on this.
-                Dim outputdata As String = "" & data & vbNewLine & Clipboard.GetText
+                Dim outputdata As String = "" & data & vbNewLine & readclipboard
 
                 Dim objWriter2 As System.IO.StreamWriter
                 Try
@@ -217,7 +217,7 @@ Partial Public Class MainWindow
                 refreshcopyhistory()
 
                 ' Updated only after writing, so a failed write is not retried for the same text.
-                copyhistorylastcopy = Clipboard.GetText
+                copyhistorylastcopy = readclipboard
             End If
 
         Catch ex As Exception

@@ -310,7 +310,7 @@ Partial Public Class MainWindow
         Dim wndHelper As New WindowInteropHelper(mouseaura)
         ' The current extended style is read and OR-ed, so the other extended bits are kept. Only
         ' WS_EX_TRANSPARENT is added.
-        Dim exStyle As Integer = GetWindowLong(wndHelper.Handle, GWL_EXSTYLE)
+        Dim exStyle As Integer = GetWindowLong(wndHelper.EnsureHandle(), GWL_EXSTYLE)
         exStyle = exStyle Or WS_EX_TRANSPARENT
         SetWindowLong(wndHelper.Handle, GWL_EXSTYLE, exStyle)
 

@@ -109,8 +109,8 @@ Partial Public Class MainWindow
                     ' Wrap test runs before placing an item, so an item never starts past Width -
                     ' 60. With Width 400, items sit at left 10, 70 and so on up to 310, which
                     ' gives six per row. Each wrap adds a 70 px row and counts one more row in
-                    ' coltotal.
-                    If itemsleft > itemsgrid.Width - 60 Then
+                    ' coltotal; a blank line or the end of the file places nothing and wraps nothing.
+                    If itemsleft > itemsgrid.Width - 60 AndAlso Not line = "" Then
                         itemsleft = 10
                         itemstop = itemstop + 70
                         itemsgrid.Height = itemsgrid.Height + 70
@@ -141,7 +141,7 @@ Partial Public Class MainWindow
                                     ' than once, the last matching entry wins.
                                     Do
                                         If myappspicpath(i) = line Then
-                                            itemspic.Source = New BitmapImage(New Uri(myappscustompic(i), UriKind.Relative))
+                                            itemspic.Source = New BitmapImage(New Uri(myappscustompic(i), UriKind.Absolute))
                                         End If
                                         i += 1
                                     Loop Until i >= myappspicpath.Count
@@ -228,7 +228,7 @@ Partial Public Class MainWindow
                     Dim sreader As New StreamReader(appData + "Apps\Modif\Folder\" + namain(appfile))
                     Dim text As String = sreader.ReadToEnd
                     sreader.Close()
-                    itemspic1.Source = New BitmapImage(New Uri(appData + "Apps\Modif\Folder\" + text, UriKind.Relative))
+                    itemspic1.Source = New BitmapImage(New Uri(appData + "Apps\Modif\Folder\" + text, UriKind.Absolute))
                 Else
                     itemspic1.Source = New BitmapImage(New Uri("pack://application:,,,/addfolder.png"))
                 End If
@@ -287,7 +287,7 @@ Partial Public Class MainWindow
                                     Dim i As Integer = 0
                                     Do
                                         If myappspicpath(i) = line Then
-                                            itemspic.Source = New BitmapImage(New Uri(myappscustompic(i), UriKind.Relative))
+                                            itemspic.Source = New BitmapImage(New Uri(myappscustompic(i), UriKind.Absolute))
                                         End If
                                         i += 1
                                     Loop Until i >= myappspicpath.Count
@@ -472,6 +472,11 @@ Partial Public Class MainWindow
                         My.Computer.FileSystem.RenameFile(appData + "Apps\Modif\Folder\" + fname, fnewname + ".txt")
                     End If
                 Catch ex As Exception
+                    If languages = "indonesia" Then
+                        MsgBox("Folder ini tidak dapat diubah namanya.", MsgBoxStyle.Information, "Ubah Nama Folder")
+                    Else
+                        MsgBox("This folder cannot be renamed.", MsgBoxStyle.Information, "Rename Folder")
+                    End If
                 End Try
             End If
         End If
@@ -485,14 +490,14 @@ Partial Public Class MainWindow
         MyLoadDialog.Filter = "PNG Files (*.png)|*.png|JPG Files (*.jpg)|*.jpg"
         If MyLoadDialog.ShowDialog = True Then
             Try
-                ' This overwrites any earlier pointer. It records only the picture's file name,
-                ' which is later resolved inside Modif\Folder.
-                Dim sw As New StreamWriter(appData + "Apps\Modif\Folder\" + fname)
-                sw.Write(namain(MyLoadDialog.FileName))
-                sw.Close()
                 ' The picture is copied with overwrite on, so a picture of the same name replaces
                 ' the earlier copy for every folder that points to it.
                 My.Computer.FileSystem.CopyFile(MyLoadDialog.FileName, (appData + "Apps\Modif\Folder\" + namain(MyLoadDialog.FileName)), True)
+                ' Only once the picture is in, this overwrites any earlier pointer. It records only
+                ' the picture's file name, which is later resolved inside Modif\Folder.
+                Dim sw As New StreamWriter(appData + "Apps\Modif\Folder\" + fname)
+                sw.Write(namain(MyLoadDialog.FileName))
+                sw.Close()
             Catch ex As Exception
 
             End Try

@@ -74,14 +74,14 @@ Partial Public Class MainWindow
         dialog.Filter = "PNG Files (*.png)|*.png|JPG Files (*.jpg)|*.jpg"
         If dialog.ShowDialog() = True Then
             ' Appends a path line and then a picture line to picture.txt. This is the same pair
-            ' format the default-picture handler rewrites. The record is written even if the copy
-            ' below fails.
-            Dim writer As New IO.StreamWriter(appData & "Apps\Modif\picture.txt", True)
-            writer.WriteLine(myappscurrentpath)
-            writer.WriteLine(appData & "Apps\Modif\" & namain(dialog.FileName))
-            writer.Close()
+            ' format the default-picture handler rewrites. The record is written only once the
+            ' picture is copied.
             Try
                 My.Computer.FileSystem.CopyFile(dialog.FileName, appData & "Apps\Modif\" & namain(dialog.FileName), True)
+                Dim writer As New IO.StreamWriter(appData & "Apps\Modif\picture.txt", True)
+                writer.WriteLine(myappscurrentpath)
+                writer.WriteLine(appData & "Apps\Modif\" & namain(dialog.FileName))
+                writer.Close()
             Catch ex As Exception
 
             End Try

@@ -74,6 +74,7 @@ Partial Public Class MainWindow
             Try
                 Dim extractedicon As System.Drawing.Icon = System.Drawing.Icon.ExtractAssociatedIcon(path)
                 geticon = System.Windows.Interop.Imaging.CreateBitmapSourceFromHIcon(extractedicon.Handle, Int32Rect.Empty, System.Windows.Media.Imaging.BitmapSizeOptions.FromEmptyOptions())
+                extractedicon.Dispose()
             Catch ex As Exception
                 geticon = New System.Windows.Media.Imaging.BitmapImage(New Uri("pack://application:,,,/addfile.png"))
             End Try

@@ -543,6 +543,9 @@ Partial Public Class MainWindow
                 End If
 
             End If
+        Else
+            ' The button is up, so the next press captures afresh even after a one-tick click.
+            windowisclick = False
         End If
 
 

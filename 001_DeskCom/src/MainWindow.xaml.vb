@@ -164,7 +164,7 @@ Partial Public Class MainWindow
 #Region "Own Library"
 
     '-----------------Dll Import for Windows-----------------
-    Private Declare Function GetCursorPos Lib "user32" (ByRef lpPoint As POINTAPI) As Long
+    Private Declare Function GetCursorPos Lib "user32" (ByRef lpPoint As POINTAPI) As Integer
 
     ''' <summary>
     ''' Sequential layout makes the fields reach GetCursorPos in declaration order. They must stay
@@ -172,8 +172,8 @@ Partial Public Class MainWindow
     ''' </summary>
     <StructLayout(LayoutKind.Sequential)>
     Private Structure POINTAPI
-        Public x As Long
-        Public y As Long
+        Public x As Integer
+        Public y As Integer
     End Structure
     Public Declare Function GetWindowRect Lib "user32" (ByVal HWND As Integer, ByRef lpRect As RECT) As Boolean
 
