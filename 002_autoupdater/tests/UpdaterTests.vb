@@ -40,16 +40,7 @@ Public Class UpdaterTests
         ' The changelog was fetched for the info box, and the form is up beside the question.
         Assert.Contains(Requests(), Function(r) r.Contains("/Deskcom/info.txt"))
         Assert.NotEqual("", Window("Deskcom Autoupdater"))
-        ' xdotool stays alive a while: the updater next reads the names of all processes and
-        ' fails ("connection problem") if one ends meanwhile.
-        Xdo("windowfocus " & box & " key Return sleep 2")
-        ' After the download it starts DeskCom.exe; under Mono that may end in a box with the error.
-        WaitFor(Function()
-                    Dim err = Window("autoupdater")
-                    If err <> "" Then Xdo("windowfocus " & err & " key Return")
-                    Return p.HasExited
-                End Function, "the updater did not finish")
-        Assert.Equal(File.ReadAllBytes(Path.Combine(Served, "DeskCom.exe")), File.ReadAllBytes(app & "DeskCom.exe"))
+        AcceptAndExpectTheNewBar(p, box)
     End Sub
 
     <Fact>
@@ -64,13 +55,7 @@ Public Class UpdaterTests
             Assert.Equal("", Window("Fail to Update"))
             Threading.Thread.Sleep(1000)
         Loop
-        Xdo("windowfocus " & box & " key Return sleep 2")
-        WaitFor(Function()
-                    Dim err = Window("autoupdater")
-                    If err <> "" Then Xdo("windowfocus " & err & " key Return")
-                    Return p.HasExited
-                End Function, "the updater did not finish")
-        Assert.Equal(File.ReadAllBytes(Path.Combine(Served, "DeskCom.exe")), File.ReadAllBytes(app & "DeskCom.exe"))
+        AcceptAndExpectTheNewBar(p, box)
     End Sub
 
     <Fact>
@@ -118,6 +103,19 @@ Public Class UpdaterTests
         Dim p = StartUpdater()
         Xdo("windowfocus " & WaitWindow("Fail to Update") & " key Return")
         WaitFor(Function() p.HasExited, "the updater did not close")
+    End Sub
+
+    Sub AcceptAndExpectTheNewBar(p As Process, box As String)
+        ' xdotool stays alive a while: the updater next reads the names of all processes and
+        ' fails ("connection problem") if one ends meanwhile.
+        Xdo("windowfocus " & box & " key Return sleep 2")
+        ' After the download it starts DeskCom.exe; under Mono that may end in a box with the error.
+        WaitFor(Function()
+                    Dim err = Window("autoupdater")
+                    If err <> "" Then Xdo("windowfocus " & err & " key Return")
+                    Return p.HasExited
+                End Function, "the updater did not finish")
+        Assert.Equal(File.ReadAllBytes(Path.Combine(Served, "DeskCom.exe")), File.ReadAllBytes(app & "DeskCom.exe"))
     End Sub
 
     Sub StartServer()
