@@ -71,7 +71,6 @@ Public Class update
                             If File.Exists(App_Path() + "DeskCom.old") Then File.Copy(App_Path() + "DeskCom.old", App_Path() + "DeskCom.exe", True) ' put the old one back
                             Throw
                         End Try
-                        File.Delete(App_Path() + "DeskCom.old")
                         Updates.Dispose()
                         'run new program
                         System.Diagnostics.Process.Start(App_Path() + "DeskCom.exe")
