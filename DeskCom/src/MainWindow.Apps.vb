@@ -77,10 +77,10 @@ Partial Public Class MainWindow
             ' format the default-picture handler rewrites. The record is written only once the
             ' picture is copied.
             Try
-                My.Computer.FileSystem.CopyFile(dialog.FileName, appData & "Apps\Modif\" & namain(dialog.FileName), True)
+                My.Computer.FileSystem.CopyFile(dialog.FileName, appData & "Apps\Modif\" & getfilename(dialog.FileName), True)
                 Dim writer As New IO.StreamWriter(appData & "Apps\Modif\picture.txt", True)
                 writer.WriteLine(myappscurrentpath)
-                writer.WriteLine(appData & "Apps\Modif\" & namain(dialog.FileName))
+                writer.WriteLine(appData & "Apps\Modif\" & getfilename(dialog.FileName))
                 writer.Close()
             Catch ex As Exception
 
@@ -357,7 +357,7 @@ Partial Public Class MainWindow
         End If
     End Sub
 
-    Private Sub myappsgrid_DragDrop(sender As Object, e As DragEventArgs)
+    Private Sub myappsgrid_Drop(sender As Object, e As DragEventArgs)
         Dim files() As String = e.Data.GetData(DataFormats.FileDrop)
         ' Dropped items always go to the top-level apps.txt, even while a folder is open.
         For Each file As String In files
@@ -398,18 +398,18 @@ Partial Public Class MainWindow
 
     Private Sub myappsaddfolder_MouseDown(sender As Image, e As MouseButtonEventArgs)
 
-        Dim FoName As String
+        Dim foldername As String
         If languages = "indonesia" Then
-            FoName = InputBox("Masukan nama folder", "Membuat Folder", "")
+            foldername = InputBox("Masukan nama folder", "Membuat Folder", "")
         Else
-            FoName = InputBox("Enter your foldername", "Create Folder", "")
+            foldername = InputBox("Enter your foldername", "Create Folder", "")
         End If
-        If Not FoName = "" Then
-            Dim fW As IO.FileStream
+        If Not foldername = "" Then
+            Dim folderfile As IO.FileStream
             ' A folder is a .txt file in Apps\. File.Create truncates an existing file of the same
             ' name.
-            fW = IO.File.Create(appData & "Apps\" & FoName & ".txt")
-            fW.Close()
+            folderfile = IO.File.Create(appData & "Apps\" & foldername & ".txt")
+            folderfile.Close()
             loadmyapps()
         Else
             If languages = "indonesia" Then
@@ -458,10 +458,10 @@ Partial Public Class MainWindow
     ' =========================================================================
 
     Private Sub myfolderlist_MouseDown(sender As Image, e As MouseButtonEventArgs)
-        ' The Tag is an index shared by myappsfoldergid, myappsfolderalltotal and
+        ' The Tag is an index shared by myappsfoldergrid, myappsfolderalltotal and
         ' myappsfolderheight. targetfolder is set before the button check, so the context menu
         ' acts on the clicked folder.
-        targetfolder = myappsfoldergid(sender.Tag)
+        targetfolder = myappsfoldergrid(sender.Tag)
         If e.LeftButton = MouseButtonState.Pressed Then
             ' Every time a folder is opened, its scrolling starts again at the top.
             myappsfoldertopnow = 0
@@ -665,7 +665,7 @@ Partial Public Class MainWindow
         AddHandler myappsuparrow.MouseDown, AddressOf myappsuparrow_MouseDown
         AddHandler myappsdownarrow.MouseDown, AddressOf myappsdownarrow_MouseDown
         AddHandler myappsgrid.DragEnter, AddressOf myappsgrid_DragEnter
-        AddHandler myappsgrid.Drop, AddressOf myappsgrid_DragDrop
+        AddHandler myappsgrid.Drop, AddressOf myappsgrid_Drop
     End Sub
 
     ''' <summary>

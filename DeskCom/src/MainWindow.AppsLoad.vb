@@ -27,7 +27,7 @@ Partial Public Class MainWindow
         myappscustomname.Clear()
         myappscustompic.Clear()
         myappspicpath.Clear()
-        myappsfoldergid.Clear()
+        myappsfoldergrid.Clear()
         myappsfolderalltotal.Clear()
 
         myappstop = 10
@@ -83,7 +83,7 @@ Partial Public Class MainWindow
         ' First pass: every file except apps.txt is a folder. apps.txt is read in a later pass, so
         ' folder icons are placed before loose apps.
         For Each appfile As String In Directory.GetFiles((appData + "Apps\"))
-            If Not namain(appfile) = "apps.txt" Then
+            If Not getfilename(appfile) = "apps.txt" Then
                 Dim itemstop As Integer = 10
                 Dim itemsleft As Integer = 10
                 Dim itemsgrid As New Grid
@@ -96,10 +96,10 @@ Partial Public Class MainWindow
                 itemsgrid.Opacity = 0.8
                 ' The folder's file name is kept in the Tag. The rename and change-picture
                 ' handlers read it back through targetfolder.Tag.
-                itemsgrid.Tag = namain(appfile)
+                itemsgrid.Tag = getfilename(appfile)
 
 
-                myappsfolderpath.Add(namain(appfile))
+                myappsfolderpath.Add(getfilename(appfile))
 
                 Dim streader As New StreamReader((appfile), True)
                 Dim line As String
@@ -119,7 +119,7 @@ Partial Public Class MainWindow
                     If Not line = "" Then
                         ' Folder items are stored joined to their folder with "*", which keeps
                         ' them apart from apps.txt entries that have the same path.
-                        myappsappspath.Add(namains(appfile) + "*" + line)
+                        myappsappspath.Add(getfilenamewithoutextension(appfile) + "*" + line)
                         Dim itemspic As New Image
                         Dim itemslabel As New TextBlock
                         itemsgrid.Children.Add(itemspic)
@@ -159,7 +159,7 @@ Partial Public Class MainWindow
                         itemslabel.Margin = New Thickness(itemsleft, itemstop + 35, 0, 0)
                         itemslabel.Width = 50
                         itemslabel.Height = 25
-                        itemslabel.Text = namains(line)
+                        itemslabel.Text = getfilenamewithoutextension(line)
                         If File.Exists(appData + "Apps\Modif\rename.txt") Then
                             If myappspath.Count > 0 Then
                                 Try
@@ -171,13 +171,13 @@ Partial Public Class MainWindow
                                         i += 1
                                     Loop Until i >= myappspath.Count
                                 Catch ex As Exception
-                                    itemslabel.Text = namains(line)
+                                    itemslabel.Text = getfilenamewithoutextension(line)
                                 End Try
                             Else
-                                itemslabel.Text = namains(line)
+                                itemslabel.Text = getfilenamewithoutextension(line)
                             End If
                         Else
-                            itemslabel.Text = namains(line)
+                            itemslabel.Text = getfilenamewithoutextension(line)
                         End If
                         itemslabel.FontSize = 9
                         itemslabel.TextAlignment = TextAlignment.Center
@@ -194,10 +194,10 @@ Partial Public Class MainWindow
                 Loop Until line Is Nothing
                 streader.Close()
 
-                ' myappsfolderalltotal, myappsfoldergid and myappsfolderheight are filled in the
+                ' myappsfolderalltotal, myappsfoldergrid and myappsfolderheight are filled in the
                 ' same order. One index points to the same folder in all three lists.
                 myappsfolderalltotal.Add(coltotal)
-                myappsfoldergid.Add(itemsgrid)
+                myappsfoldergrid.Add(itemsgrid)
                 myappslistgrid.Children.Add(itemsgrid)
 
                 myappsfolderheight.Add(CInt(itemsgrid.Height))
@@ -224,8 +224,8 @@ Partial Public Class MainWindow
                 itemspic1.Stretch = Stretch.Fill
                 ' Modif\Folder\<folder file name> holds only the file name of a picture. That
                 ' picture is copied into the same directory by the change-picture handler.
-                If File.Exists(appData + "Apps\Modif\Folder\" + namain(appfile)) Then
-                    Dim sreader As New StreamReader(appData + "Apps\Modif\Folder\" + namain(appfile))
+                If File.Exists(appData + "Apps\Modif\Folder\" + getfilename(appfile)) Then
+                    Dim sreader As New StreamReader(appData + "Apps\Modif\Folder\" + getfilename(appfile))
                     Dim text As String = sreader.ReadToEnd
                     sreader.Close()
                     itemspic1.Source = New BitmapImage(New Uri(appData + "Apps\Modif\Folder\" + text, UriKind.Absolute))
@@ -237,15 +237,15 @@ Partial Public Class MainWindow
                 itemslabel1.Margin = New Thickness(myappsleft, myappstop + 35, 0, 0)
                 itemslabel1.Width = 50
                 itemslabel1.Height = 25
-                itemslabel1.Text = namains(appfile)
+                itemslabel1.Text = getfilenamewithoutextension(appfile)
                 itemslabel1.FontSize = 9
                 itemslabel1.TextAlignment = TextAlignment.Center
                 itemslabel1.TextWrapping = TextWrapping.Wrap
                 itemslabel1.FontWeight = FontWeights.Bold
                 ' The folder's grid was just added, so Count - 1 is its index in the three
                 ' parallel folder lists.
-                itemspic1.Tag = myappsfoldergid.Count - 1
-                itemslabel1.Tag = myappsfoldergid.Count - 1
+                itemspic1.Tag = myappsfoldergrid.Count - 1
+                itemslabel1.Tag = myappsfoldergrid.Count - 1
                 itemspic1.ContextMenu = myappsfoldercontextmenu
                 AddHandler itemspic1.MouseDown, AddressOf myfolderlist_MouseDown
                 myappsleft = myappsleft + 60
@@ -255,7 +255,7 @@ Partial Public Class MainWindow
         ' Second pass: apps.txt holds loose apps. They continue the same grid after the folder
         ' icons, using the same 60 px column and 70 px row steps.
         For Each appfile As String In Directory.GetFiles((appData + "Apps\"))
-            If namain(appfile) = "apps.txt" Then
+            If getfilename(appfile) = "apps.txt" Then
                 Dim sr As New StreamReader(appfile, True)
                 Dim line As String
                 Do
@@ -305,7 +305,7 @@ Partial Public Class MainWindow
                         itemslabel.Margin = New Thickness(myappsleft, myappstop + 35, 0, 0)
                         itemslabel.Width = 50
                         itemslabel.Height = 25
-                        itemslabel.Text = namains(line)
+                        itemslabel.Text = getfilenamewithoutextension(line)
                         If File.Exists(appData + "Apps\Modif\rename.txt") Then
                             If myappspath.Count > 0 Then
                                 Try
@@ -317,13 +317,13 @@ Partial Public Class MainWindow
                                         i += 1
                                     Loop Until i >= myappspath.Count
                                 Catch ex As Exception
-                                    itemslabel.Text = namains(line)
+                                    itemslabel.Text = getfilenamewithoutextension(line)
                                 End Try
                             Else
-                                itemslabel.Text = namains(line)
+                                itemslabel.Text = getfilenamewithoutextension(line)
                             End If
                         Else
-                            itemslabel.Text = namains(line)
+                            itemslabel.Text = getfilenamewithoutextension(line)
                         End If
                         itemslabel.FontSize = 9
                         itemslabel.TextAlignment = TextAlignment.Center
@@ -351,49 +351,49 @@ Partial Public Class MainWindow
         ' recoloured.
         If themecolor = 0 Then
             ' The foreground property is set through late binding on an untyped loop variable.
-            For Each qqw In myappslistgrid.Children
-                If TypeOf qqw Is TextBlock Then
-                    qqw.foreground = New SolidColorBrush(Colors.Black)
-                ElseIf TypeOf qqw Is Label Then
-                    qqw.foreground = New SolidColorBrush(Colors.Black)
+            For Each listchild In myappslistgrid.Children
+                If TypeOf listchild Is TextBlock Then
+                    listchild.foreground = New SolidColorBrush(Colors.Black)
+                ElseIf TypeOf listchild Is Label Then
+                    listchild.foreground = New SolidColorBrush(Colors.Black)
                 End If
             Next
-            For Each qqwe In myfolderlistgrid.Children
-                If TypeOf qqwe Is TextBlock Then
-                    qqwe.foreground = New SolidColorBrush(Colors.Black)
-                ElseIf TypeOf qqwe Is Label Then
-                    qqwe.foreground = New SolidColorBrush(Colors.Black)
+            For Each folderchild In myfolderlistgrid.Children
+                If TypeOf folderchild Is TextBlock Then
+                    folderchild.foreground = New SolidColorBrush(Colors.Black)
+                ElseIf TypeOf folderchild Is Label Then
+                    folderchild.foreground = New SolidColorBrush(Colors.Black)
                 End If
             Next
 
         ElseIf themecolor = "1" Then
-            For Each qqw In myappslistgrid.Children
-                If TypeOf qqw Is TextBlock Then
-                    qqw.foreground = New SolidColorBrush(Colors.White)
-                ElseIf TypeOf qqw Is Label Then
-                    qqw.foreground = New SolidColorBrush(Colors.White)
+            For Each listchild In myappslistgrid.Children
+                If TypeOf listchild Is TextBlock Then
+                    listchild.foreground = New SolidColorBrush(Colors.White)
+                ElseIf TypeOf listchild Is Label Then
+                    listchild.foreground = New SolidColorBrush(Colors.White)
                 End If
             Next
-            For Each qqwe In myfolderlistgrid.Children
-                If TypeOf qqwe Is TextBlock Then
-                    qqwe.foreground = New SolidColorBrush(Colors.White)
-                ElseIf TypeOf qqwe Is Label Then
-                    qqwe.foreground = New SolidColorBrush(Colors.White)
+            For Each folderchild In myfolderlistgrid.Children
+                If TypeOf folderchild Is TextBlock Then
+                    folderchild.foreground = New SolidColorBrush(Colors.White)
+                ElseIf TypeOf folderchild Is Label Then
+                    folderchild.foreground = New SolidColorBrush(Colors.White)
                 End If
             Next
         Else
-            For Each qqw In myappslistgrid.Children
-                If TypeOf qqw Is TextBlock Then
-                    qqw.foreground = New SolidColorBrush(Colors.Aqua)
-                ElseIf TypeOf qqw Is Label Then
-                    qqw.foreground = New SolidColorBrush(Colors.Aqua)
+            For Each listchild In myappslistgrid.Children
+                If TypeOf listchild Is TextBlock Then
+                    listchild.foreground = New SolidColorBrush(Colors.Aqua)
+                ElseIf TypeOf listchild Is Label Then
+                    listchild.foreground = New SolidColorBrush(Colors.Aqua)
                 End If
             Next
-            For Each qqwe In myfolderlistgrid.Children
-                If TypeOf qqwe Is TextBlock Then
-                    qqwe.foreground = New SolidColorBrush(Colors.Aqua)
-                ElseIf TypeOf qqwe Is Label Then
-                    qqwe.foreground = New SolidColorBrush(Colors.Aqua)
+            For Each folderchild In myfolderlistgrid.Children
+                If TypeOf folderchild Is TextBlock Then
+                    folderchild.foreground = New SolidColorBrush(Colors.Aqua)
+                ElseIf TypeOf folderchild Is Label Then
+                    folderchild.foreground = New SolidColorBrush(Colors.Aqua)
                 End If
             Next
         End If
@@ -492,11 +492,11 @@ Partial Public Class MainWindow
             Try
                 ' The picture is copied with overwrite on, so a picture of the same name replaces
                 ' the earlier copy for every folder that points to it.
-                My.Computer.FileSystem.CopyFile(MyLoadDialog.FileName, (appData + "Apps\Modif\Folder\" + namain(MyLoadDialog.FileName)), True)
+                My.Computer.FileSystem.CopyFile(MyLoadDialog.FileName, (appData + "Apps\Modif\Folder\" + getfilename(MyLoadDialog.FileName)), True)
                 ' Only once the picture is in, this overwrites any earlier pointer. It records only
                 ' the picture's file name, which is later resolved inside Modif\Folder.
                 Dim sw As New StreamWriter(appData + "Apps\Modif\Folder\" + fname)
-                sw.Write(namain(MyLoadDialog.FileName))
+                sw.Write(getfilename(MyLoadDialog.FileName))
                 sw.Close()
             Catch ex As Exception
 

@@ -4,7 +4,7 @@ Imports System.Windows.Media.Animation
 Partial Public Class MainWindow
     Inherits Window
 
-#Region "Auto Generate By Visual Basic"
+#Region "Bar Labels"
     ''' <summary>
     ''' Each click toggles the panel. Opening slides its grid in from a -150 left margin while
     ''' fading the window from 0.1 to 0.9. Closing slides it back out and fades it to 0.

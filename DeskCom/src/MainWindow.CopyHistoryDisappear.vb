@@ -73,7 +73,7 @@ Partial Public Class MainWindow
 
         Dim openFileDialog1 As New OpenFileDialog()
         If openFileDialog1.ShowDialog() = True Then
-            disappearpath.Text = namain(openFileDialog1.FileName)
+            disappearpath.Text = getfilename(openFileDialog1.FileName)
         Else
         End If
     End Sub
@@ -262,8 +262,8 @@ Partial Public Class MainWindow
             copyhistoryrecent2copy.Tag = ""
             copyhistoryrecent3copy.Tag = ""
             Dim listdate As New List(Of String)()
-            For Each foundFile__1 As String In System.IO.Directory.GetFiles(appData & "Copyhistory")
-                listdate.Add(foundFile__1)
+            For Each foundfile As String In System.IO.Directory.GetFiles(appData & "Copyhistory")
+                listdate.Add(foundfile)
             Next
             ' File names are compared as numbers, so 2.txt sorts before 10.txt; a plain string
             ' sort would put 10 first.
@@ -272,7 +272,7 @@ Partial Public Class MainWindow
 
             Dim length As Integer
             Dim result As String
-            Dim ublru As String
+            Dim skippeddate As String
 
             length = listdate.Count
 
@@ -303,7 +303,7 @@ Partial Public Class MainWindow
                         copyhistoryrecent3date.Text = objReader.ReadLine
                         copyhistoryrecent3copy.Tag = (listdate(length - i))
                     Else
-                        ublru = objReader.ReadLine
+                        skippeddate = objReader.ReadLine
                     End If
                     result = objReader.ReadToEnd
 
@@ -349,15 +349,15 @@ Partial Public Class MainWindow
 
             Dim length As Integer = listall.Count - 1
             Dim result As String = ""
-            Dim outputdatexe As String = ""
+            Dim historyentry As String = ""
             ' Walks from the highest number down, so the newest entry is listed first, with its
             ' date line included.
             For i As Integer = 0 To length
                 Dim objReader As New System.IO.StreamReader((listall(length - i)))
                 result = objReader.ReadToEnd
                 objReader.Close()
-                outputdatexe = "============" & result & vbNewLine
-                copyhistoryallhistorytext.Text = copyhistoryallhistorytext.Text & outputdatexe
+                historyentry = "============" & result & vbNewLine
+                copyhistoryallhistorytext.Text = copyhistoryallhistorytext.Text & historyentry
             Next
 
         Catch ex As Exception
@@ -377,8 +377,8 @@ Partial Public Class MainWindow
     End Sub
     Private Sub copyhistorydeleteall_Click(sender As Object, e As System.Windows.RoutedEventArgs)
         Try
-            For Each foundFile__1 As String In System.IO.Directory.GetFiles(appData & "Copyhistory")
-                System.IO.File.Delete(foundFile__1)
+            For Each foundfile As String In System.IO.Directory.GetFiles(appData & "Copyhistory")
+                System.IO.File.Delete(foundfile)
             Next
             ' With the folder empty, numbering starts again from 0.txt.
             refreshcopyhistory()

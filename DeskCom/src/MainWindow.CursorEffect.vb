@@ -68,7 +68,7 @@ Partial Public Class MainWindow
         End If
     End Sub
 
-    Private Sub mouseauradetector_tick(sender As Object, e As EventArgs)
+    Private Sub mouseauradetector_Tick(sender As Object, e As EventArgs)
         Dim MouseState As Integer = GetAsyncKeyState(1)
         If Not MouseState = 0 Then
             ismouseclicked = True

@@ -375,17 +375,17 @@ Partial Public Class MainWindow
     ''' WScript.Shell COM object, so the program starts at logon.
     ''' </summary>
     Sub createshortcut()
-        Dim strDesktop As Object
+        Dim startupfolder As Object
         Dim objShortcut As Object
         Dim oShell As Object = CreateObject("WScript.Shell")
         oShell = CreateObject("WScript.Shell")
         With oShell
             ' SpecialFolders("Startup") returns the folder path without a trailing separator, so
             ' the file name below adds its own backslash.
-            strDesktop = .SpecialFolders("Startup")
+            startupfolder = .SpecialFolders("Startup")
             ' CreateShortcut only builds the shortcut in memory, or loads it if the file already
             ' exists. Nothing reaches disk until Save.
-            objShortcut = .CreateShortcut(strDesktop & "\DeskCom.lnk")
+            objShortcut = .CreateShortcut(startupfolder & "\DeskCom.lnk")
         End With
         ' App_Path() is joined straight to the file name with no separator, so it has to return
         ' the folder with a trailing backslash.
@@ -424,16 +424,16 @@ Partial Public Class MainWindow
     ''' the shortcut points.
     ''' </summary>
     Function checkshortcut() As Boolean
-        Dim strDesktop As Object
+        Dim startupfolder As Object
         Dim oShell As Object = CreateObject("WScript.Shell")
         Dim shortcutfile As Object
         oShell = CreateObject("WScript.Shell")
         With oShell
-            strDesktop = .SpecialFolders("Startup")
+            startupfolder = .SpecialFolders("Startup")
         End With
         ' Built the same way as in deleteshortcut, so the result agrees with what that method
         ' removes.
-        shortcutfile = strDesktop & "\Deskcom.lnk"
+        shortcutfile = startupfolder & "\Deskcom.lnk"
         If File.Exists(shortcutfile) Then
             Return True
         Else

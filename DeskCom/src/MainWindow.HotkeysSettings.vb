@@ -346,20 +346,20 @@ Partial Public Class MainWindow
             ' bar, the usable area starts at 40 and is 1040 tall.
             screentop = Height
             screenheight = SystemParameters.PrimaryScreenHeight - Height
-            Dim foregroundwindowz As Integer = GetForegroundWindow
+            Dim foregroundwindow As Integer = GetForegroundWindow
             ' Only maximized windows are resized, and only in multimode 0, so that they fit under
             ' the bar.
-            If IsZoomed(foregroundwindowz) <> 0 Then
+            If IsZoomed(foregroundwindow) <> 0 Then
                 If multimode = 0 Then
                     Dim wr As New RECT
-                    GetWindowRect(foregroundwindowz, wr)
+                    GetWindowRect(foregroundwindow, wr)
                     ' While the bar is collapsed because of the disappear list, maximized windows
                     ' are left full size.
                     If isdisappear = False Then
                         ' The window is moved only when its height differs, so it is not moved
                         ' again on every tick.
                         If (wr.Bottom - wr.Top) <> screenheight Then
-                            MoveWindow(foregroundwindowz, 0, Height, screenwidth, screenheight, True)
+                            MoveWindow(foregroundwindow, 0, Height, screenwidth, screenheight, True)
                         End If
                     End If
                 End If

@@ -31,9 +31,9 @@ Partial Public Class MainWindow
                 window2.Stop()
                 window3.Stop()
                 window4.Stop()
-                Dim 窗口x, 窗口y As Integer
-                窗口x = Windows.Forms.Control.MousePosition.X '实时获取鼠标x
-                窗口y = Windows.Forms.Control.MousePosition.Y '实时获取鼠标y
+                Dim mousex, mousey As Integer
+                mousex = Windows.Forms.Control.MousePosition.X '实时获取鼠标x
+                mousey = Windows.Forms.Control.MousePosition.Y '实时获取鼠标y
                 ' This handle is kept in forewindow until the record tick.
                 forewindow = GetForegroundWindow()
 
@@ -42,7 +42,7 @@ Partial Public Class MainWindow
                 ' mode 4 is left 1, right column top 2, bottom 3; mode 5 is a 2x2 grid numbered
                 ' down each column. Mode 0 matches no branch, so all four timers stay stopped.
                 If multimode = 1 Then
-                    If 窗口x < multivertical.Left Then
+                    If mousex < multivertical.Left Then
                         winpos = 1
                     Else
                         winpos = 2
@@ -54,7 +54,7 @@ Partial Public Class MainWindow
                     window3.Stop()
                     window4.Stop()
                 ElseIf multimode = 2 Then
-                    If 窗口y < multihorizontal.Top Then
+                    If mousey < multihorizontal.Top Then
                         winpos = 1
                     Else
                         winpos = 2
@@ -64,8 +64,8 @@ Partial Public Class MainWindow
                     window3.Stop()
                     window4.Stop()
                 ElseIf multimode = 3 Then
-                    If 窗口x < multivertical.Left Then
-                        If 窗口y < multihorizontal.Top Then
+                    If mousex < multivertical.Left Then
+                        If mousey < multihorizontal.Top Then
                             winpos = 1
                         Else
                             winpos = 2
@@ -78,10 +78,10 @@ Partial Public Class MainWindow
                     window3.Start()
                     window4.Stop()
                 ElseIf multimode = 4 Then
-                    If 窗口x < multivertical.Left Then
+                    If mousex < multivertical.Left Then
                         winpos = 1
                     Else
-                        If 窗口y < multihorizontal.Top Then
+                        If mousey < multihorizontal.Top Then
                             winpos = 2
                         Else
                             winpos = 3
@@ -93,8 +93,8 @@ Partial Public Class MainWindow
                     window3.Start()
                     window4.Stop()
                 ElseIf multimode = 5 Then
-                    If 窗口x < multivertical.Left Then
-                        If 窗口y < multihorizontal.Top Then
+                    If mousex < multivertical.Left Then
+                        If mousey < multihorizontal.Top Then
                             winpos = 1
                         Else
                             winpos = 2
@@ -102,7 +102,7 @@ Partial Public Class MainWindow
                     Else
                         ' The right column has its own divider, so its rows can split at a
                         ' different height from the left column.
-                        If 窗口y < multihorizontal2.Top Then
+                        If mousey < multihorizontal2.Top Then
                             winpos = 3
                         Else
                             winpos = 4

@@ -239,7 +239,7 @@ Partial Public Class MainWindow
         AddHandler musicplayervolume.ValueChanged, AddressOf musicplayervolume_ValueChanged
         AddHandler musicplayerforward.MouseDown, AddressOf musicplayerforward_MouseDown
         AddHandler musicplayerbackward.MouseDown, AddressOf musicplayerbackward_MouseDown
-        AddHandler musicplayeralbumbutton.Click, AddressOf musicplayeralbumbbutton_Click
+        AddHandler musicplayeralbumbutton.Click, AddressOf musicplayeralbumbutton_Click
         musicplayer.Content = musicplayergrid
     End Sub
 
@@ -316,7 +316,7 @@ Partial Public Class MainWindow
 
         ' Neither timer is started here, so there are no ticks until Start is called.
         AddHandler mouseauraplayer.Tick, AddressOf mouseauraplayer_Tick
-        AddHandler mouseauradetector.Tick, AddressOf mouseauradetector_tick
+        AddHandler mouseauradetector.Tick, AddressOf mouseauradetector_Tick
     End Sub
 
 End Class

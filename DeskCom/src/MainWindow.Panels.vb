@@ -106,7 +106,7 @@ Partial Public Class MainWindow
     Dim myappsgrid, myappslistgrid, myfolderlistgrid As New Grid
     Dim myappsaddfile, myappsaddfolder, myappsbackfolder, myappsclearall As New Image
     Dim myappsaddfilelabel, myappsaddfolderlabel, myappsbackfolderlabel, myappsclearalllabel As New TextBlock
-    Dim myappsfoldergid As New List(Of Grid)
+    Dim myappsfoldergrid As New List(Of Grid)
     Dim myappsitemcontextmenu As New ContextMenu
     Dim myappsfoldercontextmenu As New ContextMenu
     Dim myappscustomname As New List(Of String)

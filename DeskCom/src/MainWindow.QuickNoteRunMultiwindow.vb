@@ -7,7 +7,7 @@ Imports System.Windows.Media.Imaging
 
 Partial Public Class MainWindow
     Inherits System.Windows.Window
-#Region "Variables"
+#Region "Panels"
 
 #Region "Quick Note"
     ''' <summary>

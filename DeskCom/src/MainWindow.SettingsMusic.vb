@@ -195,7 +195,7 @@ Partial Public Class MainWindow
                 bar.Background = New LinearGradientBrush(Color.FromRgb(229, 249, 26), Color.FromRgb(255, 255, 255), 90)
                 settingstheme.SelectedIndex = 3
                 changefontcolor(FontColor.black)
-            Case Themepattern.gigi
+            Case Themepattern.gold
                 bar.Background = New LinearGradientBrush(Color.FromRgb(174, 174, 52), Color.FromRgb(255, 255, 255), 90)
                 settingstheme.SelectedIndex = 4
                 changefontcolor(FontColor.black)
@@ -303,7 +303,7 @@ Partial Public Class MainWindow
             ' handler.
             mplayer.Source = New Uri(path, UriKind.Absolute)
             mplayer.Play()
-            musicplayersong.Text = namains(path)
+            musicplayersong.Text = getfilenamewithoutextension(path)
             showmessenger(musicplayersong.Text)
         Catch
             If languages = "indonesia" Then
@@ -326,9 +326,9 @@ Partial Public Class MainWindow
                 Dim temp As String
                 For Each temp In Directory.GetFiles(targetdir)
 
-                    ' Entries are shown through namains, and deletion relies on that form to match
+                    ' Entries are shown through getfilenamewithoutextension, and deletion relies on that form to match
                     ' a song.
-                    albummusiclist.Items.Add(namains(temp))
+                    albummusiclist.Items.Add(getfilenamewithoutextension(temp))
                 Next
 
                 albummusiclist.Visibility = Windows.Visibility.Visible
@@ -416,7 +416,7 @@ Partial Public Class MainWindow
         End Try
     End Sub
 
-    Private Sub musicplayeralbumbbutton_Click(sender As Object, e As RoutedEventArgs)
+    Private Sub musicplayeralbumbutton_Click(sender As Object, e As RoutedEventArgs)
         album.Show()
     End Sub
 
@@ -476,7 +476,7 @@ Partial Public Class MainWindow
                     Try
                         ' A copy overwrites any file of the same name in the album. Each copy has
                         ' its own Try, so one failure does not skip the files after it.
-                        My.Computer.FileSystem.CopyFile(temp, appData + "Music\" & albumalbumlist.SelectedItem & "\" & namain(temp), True)
+                        My.Computer.FileSystem.CopyFile(temp, appData + "Music\" & albumalbumlist.SelectedItem & "\" & getfilename(temp), True)
                     Catch ex As Exception
                     End Try
                 Next
@@ -513,7 +513,7 @@ Partial Public Class MainWindow
                     ' If the file being deleted is the playing track, the player is stopped and
                     ' its source cleared before the delete. Any other deletion keeps playback
                     ' running through musicresume.
-                    If namains(musicplayerlist(musicplayercurrent)) = albummusiclist.SelectedItem Then
+                    If getfilenamewithoutextension(musicplayerlist(musicplayercurrent)) = albummusiclist.SelectedItem Then
                         mplayer.Stop()
                         mplayer.Source = Nothing
                         mplayer.Close()
@@ -589,7 +589,7 @@ Partial Public Class MainWindow
         If albumalbumlist.SelectedItem <> "" Then
             ' If the album being deleted is the one playing, the player is stopped and closed
             ' first. Otherwise playback continues while the lists are rebuilt.
-            If namain(musicplayercurrentalbum) = albumalbumlist.SelectedItem Then
+            If getfilename(musicplayercurrentalbum) = albumalbumlist.SelectedItem Then
                 mplayer.Stop()
                 mplayer.Close()
                 musicplayercurrent = 0
@@ -623,8 +623,8 @@ Partial Public Class MainWindow
         musicplayeralbum.Items.Clear()
         albumalbumlist.Items.Clear()
         For Each albumfolder As String In Directory.GetDirectories(appData + "Music\")
-            musicplayeralbum.Items.Add(namain(albumfolder))
-            albumalbumlist.Items.Add(namain(albumfolder))
+            musicplayeralbum.Items.Add(getfilename(albumfolder))
+            albumalbumlist.Items.Add(getfilename(albumfolder))
         Next
         If musicplayeralbum.Items.Contains(playeralbum) Then musicplayeralbum.SelectedItem = playeralbum
     End Sub

@@ -31,7 +31,7 @@ Partial Public Class MainWindow
     '----other------------------------------
     '---DEKLARASI FUNCTION-----------------------------------'
     'agar memudahkan maka nama path harus disederhanakan terlebih dahulu sebelum dicocokan dengan nama spesifik software pada mainapp.vb
-    Function namain(ByVal path As String) As String
+    Function getfilename(ByVal path As String) As String
         ' Drops one leading character at a time until no backslash is left, so only the text after
         ' the last backslash remains. For example, "C:\Tools\app.exe" gives "app.exe". An empty
         ' path gives "".
@@ -40,26 +40,26 @@ Partial Public Class MainWindow
             path = Mid(path, 2)
             infolder = InStr(path, "\")
         Loop Until infolder <= 0
-        namain = path
+        getfilename = path
     End Function
     ''' <summary>
     ''' Remove file format and .exe file format
     ''' </summary>
     ''' <param name="path">the source name of file</param>
-    Function namains(ByVal path As String) As String
+    Function getfilenamewithoutextension(ByVal path As String) As String
         Dim infolder As Integer
         Do
             path = Mid(path, 2)
             infolder = InStr(path, "\")
         Loop Until infolder <= 0
-        namains = path
+        getfilenamewithoutextension = path
         ' Nothing compares as 0 against the Integer result of InStr here, so this loop runs only
         ' when the name has a dot. It then trims from the end until no dot is left, which removes
         ' everything from the first dot onward. For example, "C:\x\my.app.exe" gives "my".
-        If InStr(namains, ".") <> Nothing Then
+        If InStr(getfilenamewithoutextension, ".") <> Nothing Then
             Do
-                namains = Strings.Left(namains, namains.Length - 1)
-                infolder = InStr(namains, ".")
+                getfilenamewithoutextension = Strings.Left(getfilenamewithoutextension, getfilenamewithoutextension.Length - 1)
+                infolder = InStr(getfilenamewithoutextension, ".")
             Loop Until infolder <= 0
         End If
     End Function

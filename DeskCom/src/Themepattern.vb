@@ -7,7 +7,7 @@ Public Enum Themepattern
     blue
     green
     yellow
-    gigi
+    gold
     pink
     magenta
     red
