@@ -1,21 +1,8 @@
-Imports System.ComponentModel
 Imports System.IO
-Imports System.Threading
-
-Imports System.Net.Mail
-
 Imports Microsoft.Win32
-Imports System.Drawing.Imaging
-
-Imports System.Security.Cryptography
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Media
-Imports System.Windows.Threading
-
-Imports System.Windows.Input
-Imports System.Runtime.InteropServices
-Imports System.IO.Compression
 
 Partial Public Class MainWindow
     Inherits System.Windows.Window

@@ -1,10 +1,7 @@
 Imports System.Windows
-Imports System.Windows.Controls
-Imports System.Windows.Controls.Primitives
 Imports System.Windows.Input
 Imports System.Windows.Interop
 Imports System.Windows.Media.Animation
-Imports System.Windows.Threading
 Imports System.IO
 
 Partial Public Class MainWindow

@@ -1,9 +1,6 @@
-Imports Microsoft.Win32
-Imports System.Runtime.InteropServices
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Media
-Imports System.Windows.Interop
 
 Partial Public Class MainWindow
     Inherits Window

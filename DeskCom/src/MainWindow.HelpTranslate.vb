@@ -1,15 +1,8 @@
 Imports System.Windows
-Imports System.Windows.Threading
-Imports Microsoft.Win32
 Imports System.IO
-Imports System.IO.Path
 Imports System.Windows.Controls
-Imports System.Windows.Controls.Primitives
 Imports System.Windows.Input
-Imports System.Runtime.InteropServices
 Imports System.Windows.Interop
-Imports System.Windows.Media.Animation
-Imports System.Media
 Partial Public Class MainWindow
     Inherits Window
 

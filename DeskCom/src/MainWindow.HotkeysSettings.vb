@@ -1,17 +1,9 @@
 Imports System.Threading.Thread
-Imports System.Windows.Threading
-Imports System.Windows.Media
 Imports System.Windows.Media.Imaging
 Imports System.Windows.Input
 Imports System.Windows.Media.Animation
-Imports System.Windows.Controls
 Imports System.Windows
 Imports System.IO
-Imports System.Security.Cryptography
-Imports Microsoft.Win32
-Imports System.Windows.Interop
-Imports System.Security.Permissions
-Imports System.Runtime.InteropServices
 Imports Keys = System.Windows.Forms.Keys
 
 Partial Public Class MainWindow

@@ -1,6 +1,4 @@
-Imports Microsoft.Win32
 Imports System.Windows
-Imports System.Windows.Threading
 Imports System.Windows.Interop
 
 Partial Public Class MainWindow

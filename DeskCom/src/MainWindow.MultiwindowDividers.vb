@@ -1,12 +1,9 @@
 Imports System.IO
 Imports Microsoft.Win32
-Imports System.Runtime.Serialization.Formatters.Binary
-Imports System.Environment
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Input
 Imports System.Windows.Media.Animation
-Imports System.Windows.Threading
 
 Partial Public Class MainWindow
     Inherits Window

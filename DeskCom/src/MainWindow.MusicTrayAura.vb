@@ -3,7 +3,6 @@ Imports System.Windows.Input
 Imports System.Windows.Media
 Imports System.Windows.Media.Imaging
 Imports System.Windows.Controls
-Imports System.Windows.Threading
 Imports System.Windows.Interop
 
 Partial Public Class MainWindow

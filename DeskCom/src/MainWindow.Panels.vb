@@ -1,13 +1,8 @@
 Imports System.Windows
 Imports System.Windows.Controls
 Imports System.Windows.Interop
-Imports System.Drawing.Imaging
 Imports System.Windows.Threading
 Imports System.Windows.Media.Animation
-Imports System.Windows.Media.Effects
-Imports Microsoft.Win32
-Imports System.Data.Common
-Imports System.Windows.Automation
 Partial Public Class MainWindow
     Inherits Window
 

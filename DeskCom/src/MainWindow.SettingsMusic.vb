@@ -1,14 +1,9 @@
 Imports System.IO
-Imports System.Windows.Threading
 Imports Microsoft.Win32
 Imports System.Windows
 Imports System.Windows.Controls
-Imports System.Windows.Documents
 Imports System.Windows.Input
 Imports System.Windows.Media
-Imports System.Windows.Media.Animation
-Imports System.Windows.Shapes
-Imports System.Collections.Generic
 Imports System.Windows.Media.Imaging
 
 

@@ -1,20 +1,9 @@
 Imports System.IO
-Imports System.IO.Compression
-Imports System.Security.Policy
 Imports System.Windows
 Imports System.Windows.Controls
-Imports System.Windows.Documents
-Imports System.Windows.Ink
 Imports System.Windows.Input
 Imports System.Windows.Interop
-Imports System.Windows.Markup
-Imports System.Windows.Media
 Imports System.Windows.Media.Animation
-Imports System.Windows.Resources
-Imports System.Windows.Shapes
-Imports System.Windows.Threading
-Imports System.Drawing
-Imports Microsoft.Win32
 
 Partial Public Class MainWindow
     Inherits System.Windows.Window

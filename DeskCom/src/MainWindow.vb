@@ -1,9 +1,6 @@
 Imports System.Runtime.InteropServices
 Imports System.Windows
 Imports System.Windows.Controls
-Imports System.Windows.Media.Animation
-Imports Microsoft.Win32
-Imports System.Windows.Threading
 Imports System.Windows.Input
 
 Partial Public Class MainWindow

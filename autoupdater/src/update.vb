@@ -1,6 +1,5 @@
 Imports System.Threading
 Imports System.IO
-Imports System.IO.IsolatedStorage
 Public Class update
     Dim timeouts As Integer = 0
     Public apppath As String = Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
