@@ -117,8 +117,7 @@ Partial Public Class MainWindow
         ' Folder files stay as empty files, so folders with no entries survive. Files in
         ' Apps\Modif are not touched.
         For Each val As String In IO.Directory.GetFiles(appData & "Apps\")
-            Dim fileofapps As String = val
-            Dim removeapps As New IO.StreamWriter(fileofapps)
+            Dim removeapps As New IO.StreamWriter(val)
             removeapps.Write("")
             removeapps.Close()
         Next
@@ -154,11 +153,8 @@ Partial Public Class MainWindow
     ''' first character.
     ''' </summary>
     Function retrieveappfromfolder(ByVal path As String) As String
-        Dim newline As String = ""
-        newline = path
-        Dim count, count2 As Integer
-        count = 0
-        count2 = 0
+        Dim newline As String = path
+        Dim count As Integer
         Do
             newline = Mid(newline, 2)
             count = InStr(newline, "*")
@@ -171,8 +167,7 @@ Partial Public Class MainWindow
     ''' becomes 5, and Left gives "Games".
     ''' </summary>
     Function retrievefolder(ByVal path As String) As String
-        Dim newline As String = ""
-        newline = path
+        Dim newline As String = path
         Dim count, count2 As Integer
         count = 0
         count2 = 0
@@ -321,11 +316,11 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub myappsclearall_MouseDown(sender As Image, e As MouseButtonEventArgs)
-        Dim confirmation As String
+        Dim confirmation As MsgBoxResult
         If languages = "indonesia" Then
-            confirmation = CStr(MsgBox("Apakah anda ingin menghapus seluruh file dan folder dari Menu Aplikasi ?", MsgBoxStyle.YesNo, "Menghapus Semua"))
+            confirmation = MsgBox("Apakah anda ingin menghapus seluruh file dan folder dari Menu Aplikasi ?", MsgBoxStyle.YesNo, "Menghapus Semua")
         Else
-            confirmation = CStr(MsgBox("Do you really intend to remove all shortcut(s) and folder(s) from Application Menu ?", MsgBoxStyle.YesNo, "Delete All Application"))
+            confirmation = MsgBox("Do you really intend to remove all shortcut(s) and folder(s) from Application Menu ?", MsgBoxStyle.YesNo, "Delete All Application")
         End If
         If confirmation = vbYes Then
             Try

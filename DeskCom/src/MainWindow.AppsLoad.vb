@@ -45,7 +45,7 @@ Partial Public Class MainWindow
         ' myappspath matches index i in myappscustomname. Blank lines are not added to either
         ' list.
         If File.Exists(appData + "Apps\Modif\rename.txt") Then
-            Dim sr As New StreamReader((appData + "Apps\Modif\rename.txt"), True)
+            Dim sr As New StreamReader(appData + "Apps\Modif\rename.txt", True)
             Dim line As String
             Do
                 line = sr.ReadLine
@@ -63,7 +63,7 @@ Partial Public Class MainWindow
         ' picture.txt uses the same pair layout: an app path, then the picture to show for it.
         ' Index i in myappspicpath matches index i in myappscustompic.
         If File.Exists(appData + "Apps\Modif\picture.txt") Then
-            Dim sr As New StreamReader((appData + "Apps\Modif\picture.txt"), True)
+            Dim sr As New StreamReader(appData + "Apps\Modif\picture.txt", True)
             Dim line As String
             Do
                 line = sr.ReadLine
@@ -82,7 +82,7 @@ Partial Public Class MainWindow
 
         ' First pass: every file except apps.txt is a folder. apps.txt is read in a later pass, so
         ' folder icons are placed before loose apps.
-        For Each appfile As String In Directory.GetFiles((appData + "Apps\"))
+        For Each appfile As String In Directory.GetFiles(appData + "Apps\")
             If Not getfilename(appfile) = "apps.txt" Then
                 Dim itemstop As Integer = 10
                 Dim itemsleft As Integer = 10
@@ -101,7 +101,7 @@ Partial Public Class MainWindow
 
                 myappsfolderpath.Add(getfilename(appfile))
 
-                Dim streader As New StreamReader((appfile), True)
+                Dim streader As New StreamReader(appfile, True)
                 Dim line As String
                 Dim coltotal As Integer = 0
                 Do
@@ -254,7 +254,7 @@ Partial Public Class MainWindow
 
         ' Second pass: apps.txt holds loose apps. They continue the same grid after the folder
         ' icons, using the same 60 px column and 70 px row steps.
-        For Each appfile As String In Directory.GetFiles((appData + "Apps\"))
+        For Each appfile As String In Directory.GetFiles(appData + "Apps\")
             If getfilename(appfile) = "apps.txt" Then
                 Dim sr As New StreamReader(appfile, True)
                 Dim line As String
@@ -492,7 +492,7 @@ Partial Public Class MainWindow
             Try
                 ' The picture is copied with overwrite on, so a picture of the same name replaces
                 ' the earlier copy for every folder that points to it.
-                My.Computer.FileSystem.CopyFile(MyLoadDialog.FileName, (appData + "Apps\Modif\Folder\" + getfilename(MyLoadDialog.FileName)), True)
+                My.Computer.FileSystem.CopyFile(MyLoadDialog.FileName, appData + "Apps\Modif\Folder\" + getfilename(MyLoadDialog.FileName), True)
                 ' Only once the picture is in, this overwrites any earlier pointer. It records only
                 ' the picture's file name, which is later resolved inside Modif\Folder.
                 Dim sw As New StreamWriter(appData + "Apps\Modif\Folder\" + fname)

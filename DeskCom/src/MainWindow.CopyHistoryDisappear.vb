@@ -125,13 +125,13 @@ Partial Public Class MainWindow
             animation1.From = New Thickness(-150, 0, 0, 0)
             animation1.To = New Thickness(0, 0, 0, 0)
 
-            animation1.Duration() = New Duration(TimeSpan.FromSeconds(0.5))
+            animation1.Duration = New Duration(TimeSpan.FromSeconds(0.5))
             copyhistorygrid.BeginAnimation(FrameworkElement.MarginProperty, animation1)
 
             Dim animation As New Animation.DoubleAnimation()
             animation.From = 0.1
             animation.To = 0.9
-            animation.Duration() = New Duration(TimeSpan.FromSeconds(0.5))
+            animation.Duration = New Duration(TimeSpan.FromSeconds(0.5))
             copyhistory.BeginAnimation(Window.OpacityProperty, animation)
 
 
@@ -147,13 +147,13 @@ Partial Public Class MainWindow
             animation1.From = copyhistorygrid.Margin
             animation1.To = New Thickness(copyhistorygrid.Margin.Left, 0, 0, 0)
 
-            animation1.Duration() = New Duration(TimeSpan.FromSeconds(0.5))
+            animation1.Duration = New Duration(TimeSpan.FromSeconds(0.5))
             copyhistorygrid.BeginAnimation(FrameworkElement.MarginProperty, animation1)
 
             Dim animation As New Animation.DoubleAnimation()
             animation.From = 0.9
             animation.To = 0
-            animation.Duration() = New Duration(TimeSpan.FromSeconds(0.5))
+            animation.Duration = New Duration(TimeSpan.FromSeconds(0.5))
             copyhistory.BeginAnimation(Window.OpacityProperty, animation)
             iscopyhistory = False
         End If
@@ -185,13 +185,12 @@ Partial Public Class MainWindow
                 End Try
 
                 'create files
-                Dim uttl As Integer = fileslist
-                Dim path As String = appData & "Copyhistory\" & uttl & ".txt"
+                Dim path As String = appData & "Copyhistory\" & fileslist & ".txt"
                 'Write to files
-                Dim data As String = "" & Now.Day & "/" & Now.Month & "/" & Now.Year & ", " & Now.Hour & ":" & Now.Minute & ""
+                Dim data As String = Now.Day & "/" & Now.Month & "/" & Now.Year & ", " & Now.Hour & ":" & Now.Minute
                 ' Entry layout is the date on the first line and the clipboard text on the rest;
                 ' the readers below depend on this.
-                Dim outputdata As String = "" & data & vbNewLine & readclipboard
+                Dim outputdata As String = data & vbNewLine & readclipboard
 
                 Dim objWriter2 As System.IO.StreamWriter
                 Try
@@ -255,7 +254,6 @@ Partial Public Class MainWindow
             ' File names are compared as numbers, so 2.txt sorts before 10.txt; a plain string
             ' sort would put 10 first.
             listdate.Sort(Function(a, b) Val(System.IO.Path.GetFileNameWithoutExtension(a)).CompareTo(Val(System.IO.Path.GetFileNameWithoutExtension(b))))
-            Dim totalhistoryfile As String = ""
 
             Dim length As Integer
             Dim result As String
@@ -275,20 +273,20 @@ Partial Public Class MainWindow
 
             If length > 0 Then
                 For i As Integer = 1 To counti
-                    Dim objReader As New System.IO.StreamReader((listdate(length - i)))
+                    Dim objReader As New System.IO.StreamReader(listdate(length - i))
                     'Get date
                     If i = 1 Then
                         copyhistoryrecent1date.Text = objReader.ReadLine
-                        copyhistoryrecent1copy.Tag = (listdate(length - i))
+                        copyhistoryrecent1copy.Tag = listdate(length - i)
 
                     ElseIf i = 2 Then
 
                         copyhistoryrecent2date.Text = objReader.ReadLine
-                        copyhistoryrecent2copy.Tag = (listdate(length - i))
+                        copyhistoryrecent2copy.Tag = listdate(length - i)
                     ElseIf i = 3 Then
 
                         copyhistoryrecent3date.Text = objReader.ReadLine
-                        copyhistoryrecent3copy.Tag = (listdate(length - i))
+                        copyhistoryrecent3copy.Tag = listdate(length - i)
                     Else
                         skippeddate = objReader.ReadLine
                     End If
@@ -340,7 +338,7 @@ Partial Public Class MainWindow
             ' Walks from the highest number down, so the newest entry is listed first, with its
             ' date line included.
             For i As Integer = 0 To length
-                Dim objReader As New System.IO.StreamReader((listall(length - i)))
+                Dim objReader As New System.IO.StreamReader(listall(length - i))
                 result = objReader.ReadToEnd
                 objReader.Close()
                 historyentry = "============" & result & vbNewLine
@@ -379,7 +377,7 @@ Partial Public Class MainWindow
         Dim copypath As String = sender.tag
         Dim copydata As String = ""
         Try
-            Dim objReader As New System.IO.StreamReader((copypath))
+            Dim objReader As New System.IO.StreamReader(copypath)
             'Get date
             copydata = objReader.ReadLine
             ' Read rest

@@ -84,7 +84,7 @@ Partial Public Class MainWindow
                     mouseaura.Show()
                     ' The handle exists only after Show, so this must follow it. WS_EX_TRANSPARENT
                     ' lets clicks on the aura window reach whatever lies beneath.
-                    SetWindowLong((New WindowInteropHelper(mouseaura).Handle), GWL_EXSTYLE, GetWindowLong(New WindowInteropHelper(mouseaura).Handle, GWL_EXSTYLE) Or WS_EX_TRANSPARENT)
+                    SetWindowLong(New WindowInteropHelper(mouseaura).Handle, GWL_EXSTYLE, GetWindowLong(New WindowInteropHelper(mouseaura).Handle, GWL_EXSTYLE) Or WS_EX_TRANSPARENT)
                     ' The window is offset by 50 in each direction, so its point 50,50 sits on the
                     ' pointer. The pointer's screen pixels are turned into the window's units first.
                     Dim aurapos As Point = PresentationSource.FromVisual(mouseaura).CompositionTarget.TransformFromDevice.Transform(New Point(System.Windows.Forms.Control.MousePosition.X, System.Windows.Forms.Control.MousePosition.Y))

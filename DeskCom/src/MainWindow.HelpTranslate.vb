@@ -371,7 +371,6 @@ Partial Public Class MainWindow
         Dim startupfolder As Object
         Dim objShortcut As Object
         Dim oShell As Object = CreateObject("WScript.Shell")
-        oShell = CreateObject("WScript.Shell")
         With oShell
             ' SpecialFolders("Startup") returns the folder path without a trailing separator, so
             ' the file name below adds its own backslash.
@@ -398,7 +397,6 @@ Partial Public Class MainWindow
     Sub deleteshortcut()
         Dim oShell As Object = CreateObject("WScript.Shell")
         Dim shortcutfile As Object
-        oShell = CreateObject("WScript.Shell")
         With oShell
             shortcutfile = .SpecialFolders("Startup")
             ' This must name the same file that createshortcut writes. Windows looks up file names
@@ -420,7 +418,6 @@ Partial Public Class MainWindow
         Dim startupfolder As Object
         Dim oShell As Object = CreateObject("WScript.Shell")
         Dim shortcutfile As Object
-        oShell = CreateObject("WScript.Shell")
         With oShell
             startupfolder = .SpecialFolders("Startup")
         End With
@@ -447,7 +444,7 @@ Partial Public Class MainWindow
     ''' everything running.
     ''' </summary>
     Private Sub closeall_MouseDown(sender As Object, e As MouseButtonEventArgs)
-        Dim ans As String
+        Dim ans As MsgBoxResult
         If languages = "indonesia" Then
             ans = MsgBox("Apakah anda ingin menutup semua jendela aplikasi yang ada ?", MsgBoxStyle.YesNo, "Menutup Semua Jendela")
         Else

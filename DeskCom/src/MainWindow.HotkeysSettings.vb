@@ -296,8 +296,6 @@ Partial Public Class MainWindow
         If isautohide = True Then 'Deskcom Hide
             screenheight = SystemParameters.PrimaryScreenHeight
             screentop = 0
-            If IsZoomed(GetForegroundWindow) <> 0 Then
-            End If
             ' The top six pixel rows, Y from 0 to 5, count as the reveal zone.
             If System.Windows.Forms.Control.MousePosition.Y >= 0 And System.Windows.Forms.Control.MousePosition.Y <= 5 Then
                 ' The bar slides 3 px per tick. From Top -1 it can overshoot to 2 for one tick,

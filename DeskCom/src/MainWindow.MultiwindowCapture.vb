@@ -125,7 +125,7 @@ Partial Public Class MainWindow
                 Dim winname As String = Space(winlen) '设置winname长度，防止出现乱码  
                 GetWindowText(forewindow, winname, winlen + 1) '获取激活窗口的标题
                 ' Keeps only the first winlen characters of the buffer.
-                Dim winname1 As String = Strings.Left(winname.ToString, winlen) '从字符串左开始截取winname的winlen个字
+                Dim winname1 As String = Strings.Left(winname, winlen) '从字符串左开始截取winname的winlen个字
 
                 '排除桌面
                 If forewindow <> 0 Then

@@ -16,8 +16,6 @@ Partial Public Class MainWindow
         Dim mousepos As System.Drawing.Point = System.Windows.Forms.Control.MousePosition
         Dim posX As Integer = mousepos.X
         Dim posY As Integer = mousepos.Y
-        Dim screenwidth As Integer = SystemParameters.WorkArea.Width
-        Dim screenheight As Integer = SystemParameters.WorkArea.Height
 
 
         ' Mode 1 uses the vertical divider's full width as its zone. The other modes use a strip
@@ -220,12 +218,10 @@ Partial Public Class MainWindow
                 If multivertical.Opacity > 0 Then
                     If multimode = 1 Or multimode = 3 Or multimode = 4 Or multimode = 5 Then
                         Dim np As Point = New Point
-                        Dim origin As Point = np
                         np.Y = multivertical.Top
                         np.X = System.Windows.Forms.Control.MousePosition.X - MouseDownX
                         multivertical.Top = np.Y
                         multivertical.Left = np.X
-                        np = origin
                         ' Mode 1 has two side-by-side panes split at the vertical divider. For a
                         ' 1920 wide work area with the divider at Left 800, this gives width1 =
                         ' 800, width2 = 1120 and left2 = 800.
@@ -266,12 +262,10 @@ Partial Public Class MainWindow
                 If multihorizontal.Opacity > 0 Then
                     If multimode = 2 Or multimode = 3 Or multimode = 4 Or multimode = 5 Then
                         Dim np As Point = New Point
-                        Dim origin As Point = np
                         np.X = multihorizontal.Left
                         np.Y = System.Windows.Forms.Control.MousePosition.Y - MouseDownY
                         multihorizontal.Top = np.Y
                         multihorizontal.Left = np.X
-                        np = origin
                         If multimode = 2 Then
                             height1 = multihorizontal.Top
                             height2 = screenheight - height1
@@ -302,12 +296,10 @@ Partial Public Class MainWindow
                 If multihorizontal2.Opacity > 0 Then
                     If multimode = 5 Then
                         Dim np As Point = New Point
-                        Dim origin As Point = np
                         np.X = multihorizontal2.Left
                         np.Y = System.Windows.Forms.Control.MousePosition.Y - MouseDownY
                         multihorizontal2.Top = np.Y
                         multihorizontal2.Left = np.X
-                        np = origin
                         If multimode = 5 Then
                             height3 = multihorizontal2.Top
                             height4 = screenheight - height3
@@ -335,7 +327,7 @@ Partial Public Class MainWindow
         ' the terminating null.
         WText = Space(Length)
         GetWindowText(hwnd, WText, Length + 1)
-        WindowTitle = Strings.Left(WText.ToString, Length)
+        WindowTitle = Strings.Left(WText, Length)
 
         ' A zero handle, this window itself, and windows with an empty title are never recorded.
         If hwnd <> 0 Then
@@ -472,19 +464,16 @@ Partial Public Class MainWindow
         If isclick = True Then
             If e.LeftButton = MouseButtonState.Pressed Then
                 Dim np As Point = New Point
-                Dim origin As Point = np
                 np.Y = sender.Top
                 np.X = System.Windows.Forms.Control.MousePosition.X - MouseDownX
                 sender.Top = np.Y
                 sender.Left = np.X
-                np = origin
             End If
         End If
     End Sub
 
     Private Sub multivertical_MouseUp(sender As Window, e As Input.MouseEventArgs)
         isclick = False
-        Dim screenwidth As Integer = SystemParameters.WorkArea.Width
     End Sub
 
     Private Sub multihorizontal_MouseDown(sender As Object, e As Input.MouseEventArgs)
@@ -498,12 +487,10 @@ Partial Public Class MainWindow
         If isclick = True Then
             If e.LeftButton = MouseButtonState.Pressed Then
                 Dim np As Point = New Point
-                Dim origin As Point = np
                 np.X = sender.Left
                 np.Y = System.Windows.Forms.Control.MousePosition.Y - MouseDownY
                 sender.Top = np.Y
                 sender.Left = np.X
-                np = origin
             End If
         End If
     End Sub
@@ -522,19 +509,16 @@ Partial Public Class MainWindow
         If isclick = True Then
             If e.LeftButton = MouseButtonState.Pressed Then
                 Dim np As Point = New Point
-                Dim origin As Point = np
                 np.X = sender.Left
                 np.Y = System.Windows.Forms.Control.MousePosition.Y - MouseDownY
                 sender.Top = np.Y
                 sender.Left = np.X
-                np = origin
             End If
         End If
     End Sub
 
     Private Sub multihorizontal2_MouseUp(sender As Object, e As Input.MouseEventArgs)
         isclick = False
-        Dim screenheight As Integer = SystemParameters.WorkArea.Height
     End Sub
 
     ''' <summary>

@@ -129,7 +129,6 @@ Partial Public Class MainWindow
         ' The font controls sit 10 px lower than the icons, at 220, which roughly centers 20 px
         ' high text against a 30 px icon. The label starts at 130 + 40 = 170.
         quicknotefonttext.Margin = New Thickness(quicknotesaveas.Margin.Left + 40, quicknotemenugrid.Height - 50, 0, 0)
-        quicknotefonttext.Text = 16
         quicknotefonttext.TextWrapping = TextWrapping.NoWrap
         quicknotefonttext.Text = "Font Size"
         quicknotefonttext.FontWeight = FontWeights.Bold

@@ -17,7 +17,7 @@ Partial Public Class MainWindow
 
         ' IsChecked is a nullable Boolean, so only a definite True counts as enabled. An
         ' indeterminate state is treated as unchecked.
-        If If(settingsautohide.IsChecked = True, True, False) = True Then
+        If settingsautohide.IsChecked = True Then
             settings = "1"
             isautohide = True
         Else
@@ -41,7 +41,7 @@ Partial Public Class MainWindow
         Dim settingsfile As String = appData + "Settings\soundeffect.txt"
         Dim settings As String = ""
 
-        If If(settingssoundeffect.IsChecked = True, True, False) = True Then
+        If settingssoundeffect.IsChecked = True Then
             settings = "1"
             issoundeffect = True
         Else
@@ -59,7 +59,7 @@ Partial Public Class MainWindow
         Dim settingsfile As String = appData + "Settings\autoclose.txt"
         Dim settings As String = ""
 
-        If If(settingsautoclose.IsChecked = True, True, False) = True Then
+        If settingsautoclose.IsChecked = True Then
             settings = "1"
             isautoclose = True
         Else
@@ -80,7 +80,7 @@ Partial Public Class MainWindow
         Dim settingsfile As String = appData + "Settings\autoupdate.txt"
         Dim settings As String = ""
 
-        If If(settingsautoupdate.IsChecked = True, True, False) = True Then
+        If settingsautoupdate.IsChecked = True Then
             settings = "1"
             isautoupdate = True
         Else
@@ -95,8 +95,7 @@ Partial Public Class MainWindow
 
     Private Sub settingsautostart_Click(sender As Object, e As EventArgs)
 
-        Dim settingsfile As String = appData + "Settings\autostart.txt"
-        If If(settingsautostart.IsChecked = True, True, False) = True Then
+        If settingsautostart.IsChecked = True Then
             ' Start-up is stored as the presence of a shortcut, not as a settings file.
             createshortcut()
         Else
@@ -108,7 +107,7 @@ Partial Public Class MainWindow
     Private Sub settingsautosavess_Click(sender As Object, e As EventArgs)
         Dim settingsfile As String = appData + "Settings\autosavess.txt"
         Dim settings As String = ""
-        If If(settingsautosavess.IsChecked = True, True, False) = True Then
+        If settingsautosavess.IsChecked = True Then
             ' When enabled, this file holds the folder path itself rather than "1". Only "0" means
             ' disabled, so an empty path is saved as an empty file.
             settings = settingsautosavesspath.Text
@@ -128,7 +127,7 @@ Partial Public Class MainWindow
     Private Sub settingsenablehotkey_Click(sender As Object, e As EventArgs)
         Dim settingsfile As String = appData + "Settings\enablehotkey.txt"
         Dim settings As String = ""
-        If If(settingsenablehotkey.IsChecked = True, True, False) = True Then
+        If settingsenablehotkey.IsChecked = True Then
             settings = "1"
             isenablehotkey = True
         Else
@@ -440,7 +439,7 @@ Partial Public Class MainWindow
     Private Sub musicplayervolume_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' The slider value is divided by 100 for MediaElement's 0 to 1 volume. For example, 50
         ' gives 0.5.
-        mplayer.Volume = CDbl(musicplayervolume.Value / 100)
+        mplayer.Volume = musicplayervolume.Value / 100
     End Sub
 
     Private Sub mplayer_MediaEnded(ByVal sender As System.Object, ByVal e As System.Windows.RoutedEventArgs)
