@@ -408,9 +408,9 @@ Partial Public Class MainWindow
             loadmyapps()
         Else
             If languages = "indonesia" Then
-                MsgBox("Nama folder tidak boleh kosong", 48, "Masalah Dalam Pembuatan Folder")
+                MsgBox("Nama folder tidak boleh kosong", MsgBoxStyle.Exclamation, "Masalah Dalam Pembuatan Folder")
             Else
-                MsgBox("Folder name cannot be empty", 48, "Error Creating Folder")
+                MsgBox("Folder name cannot be empty", MsgBoxStyle.Exclamation, "Error Creating Folder")
             End If
         End If
 

@@ -66,7 +66,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub mouseauradetector_Tick(sender As Object, e As EventArgs)
-        Dim MouseState As Integer = GetAsyncKeyState(1)
+        Dim MouseState As Integer = GetAsyncKeyState(Forms.Keys.LButton)
         If Not MouseState = 0 Then
             ismouseclicked = True
         End If
@@ -74,7 +74,7 @@ Partial Public Class MainWindow
         If ismouseclicked Then
             ' Fires on release. A tick that sees the left button (virtual key 1) down sets the
             ' flag, and a later tick that reads 0 plays the aura once per click.
-            Select Case GetAsyncKeyState(1)
+            Select Case GetAsyncKeyState(Forms.Keys.LButton)
                 Case = 0
                     ismouseclicked = False
                     ' Resetting the frame and stopping the player restarts an aura still running
