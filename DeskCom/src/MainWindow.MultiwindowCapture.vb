@@ -4,14 +4,6 @@ Imports System.Windows.Interop
 Partial Public Class MainWindow
     Inherits Window
 
-
-#Region "声明变量"
-
-
-
-#End Region
-
-
 #Region "多窗口特效"
 
     Private Sub multiwindowmove_Tick(sender As Object, e As EventArgs)

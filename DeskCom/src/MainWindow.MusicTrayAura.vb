@@ -8,11 +8,6 @@ Imports System.Windows.Interop
 Partial Public Class MainWindow
     Inherits Window
 
-    'Needed to show Mouse Aura
-    'Music
-
-    'Extra
-
     ''' <summary>
     ''' Every field used here, including settings, must already be created. Calling this twice would
     ''' re-add the elements to the grid, which WPF rejects, and would double the handlers.

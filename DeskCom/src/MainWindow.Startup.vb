@@ -8,16 +8,6 @@ Imports System.Windows.Media.Animation
 Partial Public Class MainWindow
     Inherits System.Windows.Window
 
-    '--- GLOBAL VARIABLE ------------------
-    'appdata folder
-
-    '--- hotkey detection - global hotkey
-
-    '---personal window-----------------------
-
-    '---autohide---------------------------
-
-    '----other------------------------------
     '---DEKLARASI FUNCTION-----------------------------------'
     'agar memudahkan maka nama path harus disederhanakan terlebih dahulu sebelum dicocokan dengan nama spesifik software pada mainapp.vb
     Function getfilename(ByVal path As String) As String

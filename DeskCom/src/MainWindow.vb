@@ -72,15 +72,6 @@ Partial Public Class MainWindow
 
     '--------------------------------------------------------
 
-    '-----------Personal Variables-------------
-    '--------------------------------------------
-
-    '-----------Run variables-----------
-    '----------------------------------
-
-    '---------Disappear---------
-    '----------------------------
-
     '-------------MyApps Variables----------------
     Public myappstop As Integer
     Public myappsleft As Integer
@@ -127,26 +118,12 @@ Partial Public Class MainWindow
     Public MouseDownY As Integer
     '-------------------------------------------
 
-    '------------Quick Note Variables-------------
-    '---------------------------------------------
-
     '------------Music Player Variables--------------
     Public ismusicplaying As Boolean
     Public musicresume As Boolean
     Public musicplayercurrentalbum As String
     Public musicplayercurrent As Integer
     '----------------------------------------------------
-
-    '-----------Album variables-------------
-    '----------------------------------
-
-    '-----------Settings Variables-------------
-    '----------------------------------------
-
-    '------Help Variables-------
-    '----------------------------
-    '-------------------About Variables--------------
-    '-----------------------------------------------
 
     '----------------Cursor Effect Variables------------
     Public ismouseclicked As Boolean
